@@ -85,7 +85,7 @@ Public Class frmControl
               ' area in the same voice that holds a duration.
               If .TieIndexPre(i) > 0 Then
                 '先行tieが継続する高さと長さを更新
-                For k As Integer = .Index(i) - 1 To 1 Step -1
+                For k As Integer = .Area(i) - 1 To 1 Step -1
                   If ArrayDur(k, .Voice(i)) > 0 Then
                     ArrayDur(k, .Voice(i)) += .Duration(i)
                     Exit For
@@ -93,8 +93,8 @@ Public Class frmControl
                 Next
               Else
                 '該当ｴﾘｱにPitchをセット
-                ArrayPitch(.Index(i), .Voice(i)) = .PitchNumber(i)
-                ArrayDur(.Index(i), .Voice(i)) = .Duration(i)
+                ArrayPitch(.Area(i), .Voice(i)) = .PitchNumber(i)
+                ArrayDur(.Area(i), .Voice(i)) = .Duration(i)
               End If
             End If
           End With

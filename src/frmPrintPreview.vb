@@ -337,7 +337,7 @@ Partial Public Class frmPrintPreview
         For iIndex = 1 To colTies.Count
             cTies = CType(colTies(iIndex), Ties)
             With cTies
-                Dim PicNum1 As Short = aryAreaCanvas(.Area(iIndex))
+                Dim PicNum1 As Short = aryAreaCanvas(.AreaS(iIndex))
                 Dim PicNum2 As Short = aryAreaCanvas(.AreaE(iIndex))
 
                 If .Enabled(iIndex) Then
