@@ -326,7 +326,7 @@ Partial Public Class frmBase
             ' means the step is not available and nothing changes.
             If cNote.Voice(nIndex) > 0 Then
 
-                nPitchNumber = cNote.PitchNumber(nIndex)
+                nPitchNumber = cNote(nIndex)
                 'Sharp/Flat
                 If Not cSharpFlat.HalfNote(nIndex, 1, nPitchNumber) = "" Then
                     cSharpFlat.HalfInterval(cSharpFlat.HalfNote(nIndex, 1, nPitchNumber), nIndex, 1)
@@ -344,7 +344,7 @@ Partial Public Class frmBase
 
             If cNote.Voice(nIndex) > 0 Then
 
-                nPitchNumber = cNote.PitchNumber(nIndex)
+                nPitchNumber = cNote(nIndex)
                 'Sharp/Flat
                 If Not cSharpFlat.HalfNote(nIndex, -1, nPitchNumber) = "" Then
                     ' The second argument picks the direction, with 1 for sharp and -1 for flat.

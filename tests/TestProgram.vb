@@ -1,0 +1,91 @@
+Imports System.Reflection
+
+' The tests' way into the running program: one UI thread owns every window, the program is
+' started there as the application framework starts it (splash screen, then frmBase and its
+' child windows), and clicks, keys and dialogs reach the forms' own handlers.
+Public Module TestProgram
+    Private ReadOnly Work As New System.Collections.Concurrent.BlockingCollection(Of Action)
+    Private UiThread As Threading.Thread
+    Private Started As Boolean
+
+    ' Runs Body on the UI thread and rethrows what it threw.
+    Public Sub OnUi(ByVal Body As Action)
+        If UiThread Is Nothing Then
+            UiThread = New Threading.Thread(Sub()
+                                                For Each Item As Action In Work.GetConsumingEnumerable()
+                                                    Item()
+                                                Next
+                                            End Sub)
+            UiThread.SetApartmentState(Threading.ApartmentState.STA)
+            UiThread.IsBackground = True
+            UiThread.Start()
+        End If
+        Dim Failure As Exception = Nothing
+        Dim Done As New Threading.ManualResetEventSlim
+        Work.Add(Sub()
+                     Try
+                         Body()
+                     Catch ex As Exception
+                         Failure = ex
+                     Finally
+                         Done.Set()
+                     End Try
+                 End Sub)
+        Done.Wait()
+        If Failure IsNot Nothing Then Throw New Exception(Failure.ToString, Failure)
+    End Sub
+
+    Friend ReadOnly Property Forms() As Global.DeskTopHarmony2._00.My.MyProject.MyForms
+        Get
+            Return Global.DeskTopHarmony2._00.My.MyProject.Forms
+        End Get
+    End Property
+
+    ' Starts the program once, on the UI thread; the start-up checks' timer is left off.
+    Public Sub StartProgram()
+        If Started Then Exit Sub
+        Forms.SplashScreen1.Show()
+        Forms.frmBase.Show()
+        Forms.frmBase.Timer1.Enabled = False
+        Forms.SplashScreen1.Close()
+        Application.DoEvents()
+        Started = True
+    End Sub
+
+    ' Raises a control's mouse or key event as a user's input does.
+    Public Sub Raise(ByVal Target As Control, ByVal EventName As String, ByVal Args As EventArgs)
+        Target.GetType().GetMethod("On" & EventName, BindingFlags.Instance Or BindingFlags.NonPublic) _
+            .Invoke(Target, New Object() {Args})
+    End Sub
+
+    Public Sub Click(ByVal Target As Control, ByVal X As Integer, ByVal Y As Integer, Optional ByVal Button As MouseButtons = MouseButtons.Left)
+        Dim Args As New MouseEventArgs(Button, 1, X, Y, 0)
+        Raise(Target, "MouseDown", Args)
+        Raise(Target, "MouseUp", Args)
+        Raise(Target, "MouseClick", Args)
+    End Sub
+
+    Public Sub Key(ByVal Target As Control, ByVal KeyData As Keys)
+        Raise(Target, "KeyDown", New KeyEventArgs(KeyData))
+    End Sub
+
+    ' Lets Answer handle the next modal dialog of type T that Action opens, then returns.
+    Public Function WithDialog(Of T As Form)(ByVal Action As Action, ByVal Answer As Action(Of T)) As T
+        Dim Seen As T = Nothing
+        Dim Watch As New Timer With {.Interval = 50}
+        AddHandler Watch.Tick, Sub()
+                                   For Each Open As Form In Application.OpenForms
+                                       If TypeOf Open Is T AndAlso Open.Visible Then
+                                           Watch.Stop()
+                                           Seen = CType(Open, T)
+                                           Answer(Seen)
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        Watch.Start()
+        Action()
+        Watch.Dispose()
+        Return Seen
+    End Function
+End Module
