@@ -839,10 +839,71 @@ Public Module Module3
         Canvas.Invalidate()
     End Sub
 
+    ''' <summary>
+    ''' ItemNo 0 starts a new list in Box: colBoxItem is cleared and a blank first item added, so
+    ''' choosing it gives chord 0. Any other ItemNo appends chord ChordIndex, by name to the box and
+    ''' by number to colBoxItem, which keeps colBoxItem(k) matching Box.Items(k).
+    ''' </summary>
     Public Sub Change_ChordBox(ByVal Box As ChordBox, ByVal ChordIndex As Integer, ByVal ItemNo As Integer)
+        If ItemNo = 0 Then
+            colBoxItem.Clear()
+            Box.Items.Add("")
+        Else
+            Box.Items.Add(fMessage.ChordName(ChordIndex))
+            colBoxItem.Add(ChordIndex)
+        End If
     End Sub
-
+    ''' <summary>
+    ''' Rebuilds fChord.tvwChord from the chords in colChords, in the categories and groups of
+    ''' dlgNew's chord tree. Only categories and groups holding a loaded chord appear. A leaf's Tag is
+    ''' its colChords key (n + 1000 in a minor score), which frmChord's click handler builds.
+    ''' </summary>
     Public Sub ChordTreeView()
+        ' category | StringWord of the category (major, minor) | group | StringWord of the group |
+        ' chord numbers as in dlgNew, in its order
+        Dim TreeTable() As String = { _
+            "std|114|b1|115|1-5", "std|114|b3|116|11-14", "std|114|b5|117|21-23", _
+            "79th|118|7th5|123|31-36", "79th|118|7th2|124|41-44", "79th|118|7th4|125|51-54", _
+            "79th|118|9th|119|91-94", _
+            "dd|120|5V|126|101-103", "dd|120|5V7|127|111-115", "dd|120|5V9|128|121-124", _
+            "dd|120|5V7-|145|131-135", "dd|120|5V9-|146|141-144", _
+            "od|147,148|2V|149|201-203 211-215 221-224", _
+            "od|147,148|4V|150|231-233 241-245 251-254", _
+            "od|147,148|6V|151|261-263 271-275 281-284 291-294", _
+            "od|147,148|VI_3|154|301-302", _
+            "m|121|m2|129|501-502", "m|121|m4|130|511-513", "m|121|m6|131|521", _
+            "m|121|m7th2|132|531-534", "m|121|m7th4|133|541-544", "m|121|m9th|134|551-554", _
+            "m|121|m9th5|135|561-564", "m|121|m7th5-|140|571-575", "m|121|m9th5-|136|581-583", _
+            "m|121|m4V|152|601-604", "m|121|m6V|153|611-613 621-625 631-634 641-644", _
+            "m|121|m-II|137|651-652", "m|121|mIV_|138|661-662", _
+            "others|122|-II|141|311-312", "others|122|+IV7|144|321-324", "others|122|+I+IV|142|351-352", _
+            "others|122|IV+6|143|331-332 341", "others|122|I7|155|361-364", _
+            "others|122|III|156|371-375", "others|122|VI7|157|381-384", "others|122|VII|158|391-395"}
+        Dim Item() As String, Range() As String, Words() As String
+        Dim Key As String
+        Dim I As Integer
+        fChord.tvwChord.Nodes.Clear()
+        For Each Line As String In TreeTable
+            Item = Line.Split("|"c)
+            For Each Numbers As String In Item(4).Split(" "c)
+                Range = (Numbers & "-" & Numbers).Split("-"c)
+                For I = CInt(Range(0)) To CInt(Range(1))
+                    Key = CStr(I - Score.IsMinor(0) * 1000)
+                    If colChords.Contains(Key) Then
+                        With fChord.tvwChord.Nodes
+                            If Not .ContainsKey(Item(0)) Then
+                                Words = Item(1).Split(","c)
+                                .Add(Item(0), fMessage.StringWord(CInt(Words(IIf(Score.IsMinor(0), Words.Length - 1, 0)))))
+                            End If
+                            With .Item(Item(0)).Nodes
+                                If Not .ContainsKey(Item(2)) Then .Add(Item(2), fMessage.StringWord(CInt(Item(3))))
+                                .Item(Item(2)).Nodes.Add(Key, fMessage.ChordName(CInt(Key))).Tag = Key
+                            End With
+                        End With
+                    End If
+                Next I
+            Next Numbers
+        Next Line
     End Sub
 #End Region
 

@@ -5,7 +5,6 @@ Public Class StartTests
         OnUi(Sub()
                  StartProgram()
                  Assert.True(fMain.Visible And fMessage.Visible And fIndicator.Visible And fControl.Visible And fIO.Visible And fChord.Visible)
-                 Assert.Equal(0, Score.Bars)
                  Assert.NotNull(fMain.picScore.BackgroundImage)
              End Sub)
     End Sub

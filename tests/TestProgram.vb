@@ -52,6 +52,20 @@ Public Module TestProgram
         Started = True
     End Sub
 
+    ' Makes a new score through dlgNew, opened by Action (by default the New menu item).
+    Public Function NewScore(Optional ByVal Action As Action = Nothing, Optional ByVal Fill As Action(Of dlgNew) = Nothing) As dlgNew
+        If Action Is Nothing Then Action = Sub() Forms.frmBase.ToolStripMenuItemNew.PerformClick()
+        SetEdit(False)
+        Return WithDialog(Of dlgNew)(Action,
+                                     Sub(d)
+                                         d.txtTitle.Text = "Test"
+                                         d.txtCopyright.Text = "me"
+                                         d.txtID.Text = "T1"
+                                         If Fill IsNot Nothing Then Fill(d)
+                                         d.OK_Button.PerformClick()
+                                     End Sub)
+    End Function
+
     ' Raises a control's mouse or key event as a user's input does.
     Public Sub Raise(ByVal Target As Control, ByVal EventName As String, ByVal Args As EventArgs)
         Target.GetType().GetMethod("On" & EventName, BindingFlags.Instance Or BindingFlags.NonPublic) _

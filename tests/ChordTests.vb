@@ -1,0 +1,101 @@
+''' <summary>
+''' The chord table (cChord.Load), the chord trees, the chord box and chord recognition (issue 5).
+''' </summary>
+Public Class ChordTests
+    ' File > New with only the chords tagged Tags checked in dlgNew's chord tree (C major).
+    Private Sub NewExercise(ByVal ParamArray Tags() As String)
+        StartProgram()
+        WithDialog(Of dlgNew)(Sub() Forms.frmBase.ToolStripMenuItemNew.PerformClick(),
+                              Sub(d)
+                                  d.txtTitle.Text = "Chords" : d.txtCopyright.Text = "me" : d.txtID.Text = "T1"
+                                  For Each Category As TreeNode In d.trvChord.Nodes
+                                      For Each Group As TreeNode In Category.Nodes
+                                          For Each Leaf As TreeNode In Group.Nodes
+                                              Leaf.Checked = Array.IndexOf(Tags, CStr(Leaf.Tag)) >= 0
+                                          Next
+                                      Next
+                                  Next
+                                  d.OK_Button.PerformClick()
+                              End Sub)
+    End Sub
+
+    ' J4/J14: the checked chords are loaded and listed in the chord window's tree; clicking one
+    ' builds it there under its name and chord symbol.
+    <Fact>
+    Public Sub NewExerciseLoadsTheCheckedChordsIntoTheChordTree()
+        OnUi(Sub()
+                 NewExercise("1", "3", "4", "31")
+                 Dim Keys As New List(Of String), Leaves As New List(Of TreeNode)
+                 For Each c As Chord In colChords
+                     Keys.Add(c.Index)
+                 Next
+                 For Each Category As TreeNode In fChord.tvwChord.Nodes
+                     For Each Group As TreeNode In Category.Nodes
+                         For Each Leaf As TreeNode In Group.Nodes
+                             Leaves.Add(Leaf)
+                         Next
+                     Next
+                 Next
+                 Assert.Equal({"1", "3", "4", "31"}, Keys.ToArray())
+                 Assert.Equal({"1", "3", "4", "31"}, Leaves.ConvertAll(Function(n) CStr(n.Tag)).ToArray())
+                 Raise(fChord.tvwChord, "NodeMouseClick", New TreeNodeMouseClickEventArgs(Leaves(3), MouseButtons.Left, 1, 0, 0))
+                 Assert.Equal({fMessage.ChordName(31), "G7"}, {fChord.ToolStriplblName.Text, fChord.ToolStriplblChordName.Text})
+             End Sub)
+    End Sub
+
+    ' J13: a chord chosen in an area's chord box is put on its chord label by name and number.
+    <Fact>
+    Public Sub ChordChosenInTheBoxShowsItsName()
+        OnUi(Sub()
+                 NewExercise("1", "4")
+                 Dim Box As ChordBox = colChordBox(1)
+                 Box.Items.Clear()
+                 Change_ChordBox(Box, 0, 0)
+                 Change_ChordBox(Box, 1, 1)
+                 Change_ChordBox(Box, 4, 2)
+                 Box.SelectedIndex = 2
+                 Raise(Box, "DropDownClosed", EventArgs.Empty)
+                 Dim Label As ChordLabel = colChordLabel(Box.Index)
+                 Assert.Equal({"", fMessage.ChordName(1), fMessage.ChordName(4)}, {Box.Items(0), Box.Items(1), Box.Items(2)})
+                 Assert.Equal(fMessage.ChordName(4), Label.Text)
+                 Assert.Equal(4, Label.ChordIndex)
+             End Sub)
+    End Sub
+
+    ' J16: Correct All recognises V and IV from the loaded chords and reports V to IV (fault 104).
+    <Fact>
+    Public Sub CorrectAllReportsVToIV()
+        OnUi(Sub()
+                 NewExercise("1", "3", "4", "31")
+                 Dim Pitch(,) As Short = {{43, 50, 55, 59}, {41, 48, 53, 57}}
+                 For a As Integer = 0 To 1
+                     For v As Short = 1 To 4
+                         Dim n As New clsNotes(a * 4 + v)
+                         n.nArea = 1 + a * Score.Resolution : n.nBar = 1 : n.nVoice = v : n.nEnabled = True
+                         n.nPitchNumber = Pitch(a, v - 1) : n.nDuration = 1 / Score.TimeSignature_Lower
+                         colNotes.Add(n)
+                     Next
+                 Next
+                 cCorrect.Correct_All(False)
+                 Dim Found As Correct = Nothing
+                 For Each c As Correct In colCorrect
+                     If c.CorrectNumber = 104 Then Found = c
+                 Next
+                 Assert.Equal({4, 3}, {Found.ChordIndex1, Found.ChordIndex2})
+             End Sub)
+    End Sub
+
+    ' J19/J20: files and old .hm imports load chord numbers; minor chords are n + 1000 and hold
+    ' pitch classes of the harmonic minor, and numbers the table lacks are refused.
+    <Fact>
+    Public Sub LoadAddsMinorChordsAndRefusesUndefinedNumbers()
+        colChords.Clear()
+        Assert.True(cChord.Load(1014))
+        Dim V As Chord = colChords("1014")
+        Assert.Equal({11S, 7S, 11S, 2S, -1S}, {V(0), V(1), V(3), V(5), V(7)})
+        Assert.Equal({"V/3", "G", "", "B"}, {V.Name, V.ChordName1, V.ChordName2, V.ChordName3})
+        Assert.False(cChord.Load(6))
+        Assert.False(cChord.Load(131))
+        Assert.Equal(1, colChords.Count)
+    End Sub
+End Class
