@@ -13,6 +13,87 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
+    ' A note entered with the mouse on staff position Position of Area; returns its index.
+    Private Function MouseNote(ByVal Area As Integer, ByVal Position As Short) As Integer
+        ClickNote(NotesAreaX(Area), PositionY(Position, 1))
+        Return MaxNotesIndex
+    End Function
+
+    Private Sub ClickNote(ByVal X As Single, ByVal Y As Single, Optional ByVal Button As MouseButtons = MouseButtons.Left)
+        Raise(fMain.picScore, "MouseMove", New MouseEventArgs(MouseButtons.None, 0, CInt(X), CInt(Y), 0))
+        Click(fMain.picScore, CInt(X), CInt(Y), Button)
+    End Sub
+
+    ' A soprano note entered with the keyboard at the insert point; returns its index.
+    Private Function SopranoKey(ByVal Key As Keys) As Integer
+        If fIndicator.lblVoice.Tag <> 4 Then Forms.frmBase.SopranoToolStripButton.PerformClick()
+        TestProgram.Key(fMain, Key)
+        Return MaxNotesIndex
+    End Function
+
+    ' J8: a note entered without a chosen voice stays unvoiced until its voice button is pressed.
+    <Fact>
+    Public Sub VoiceButtonGivesUnvoicedNotesTheirVoice()
+        OnUi(Sub()
+                 StartProgram()
+                 NewScore()
+                 Forms.frmBase.FinishKeyPress()
+                 Dim n As Integer = MouseNote(1, 45)
+                 Assert.True(cNote.Voice(n) <= 0)
+                 Forms.frmBase.SopranoToolStripButton.PerformClick()
+                 Assert.Equal(4S, cNote.Voice(n))
+             End Sub)
+    End Sub
+
+    ' J9, J10: the selected note is raised a half step, then deleted.
+    <Fact>
+    Public Sub SharpThenDeleteTheSelectedNote()
+        OnUi(Sub()
+                 StartProgram()
+                 NewScore()
+                 Dim n As Integer = SopranoKey(Keys.D5)
+                 Forms.frmBase.SharpToolStripButton.PerformClick()
+                 Assert.Equal(68S, cNote.PitchNumber(n))
+                 Assert.Equal(1, colSharpFlat.Count)
+                 Forms.frmBase.ToolStripBtnDelete.PerformClick()
+                 Assert.False(cNote.Enabled(n))
+             End Sub)
+    End Sub
+
+    ' J11: a clicked note is tied to the next note of its voice and pitch, and untied again.
+    <Fact>
+    Public Sub TieAndUntie()
+        OnUi(Sub()
+                 StartProgram()
+                 NewScore()
+                 Dim First As Integer = SopranoKey(Keys.D5)
+                 Dim Second As Integer = SopranoKey(Keys.D5)
+                 ClickNote(cNote.LocationX(First), cNote.LocationY(First))
+                 Assert.Equal(First, CurNoteIndex)
+                 Forms.frmBase.TieToolStripButton.PerformClick()
+                 Assert.True(cNote.TieIndex(First) > 0)
+                 Assert.Equal(cNote.TieIndex(First), cNote.TieIndexPre(Second))
+                 Forms.frmBase.TieToolStripButton.PerformClick()
+                 Assert.Equal(0, cNote.TieIndex(First))
+             End Sub)
+    End Sub
+
+    ' J12: a lone automatic note lasts to the end of its bar (2/2); a fixed-length one keeps one
+    ' slot (the insert point is set by clicking the position label of area 3).
+    <Fact>
+    Public Sub FixedOrAutomaticLength()
+        OnUi(Sub()
+                 StartProgram()
+                 NewScore()
+                 Dim Auto As Integer = SopranoKey(Keys.D5)
+                 Forms.frmBase.FixToolStripButton.PerformClick()
+                 Click(collblPos(3), 2, 2)
+                 Dim Fixed As Integer = SopranoKey(Keys.D6)
+                 Assert.Equal({1.0F, 0.5F}, {cNote.Duration(Auto), cNote.Duration(Fixed)})
+                 Forms.frmBase.FixToolStripButton.PerformClick()
+             End Sub)
+    End Sub
+
     ' J6: moving over an area and clicking the upper staff places a note at that staff position.
     <Fact>
     Public Sub MouseEntersANoteAtThePointedPitch()
