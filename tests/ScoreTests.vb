@@ -94,6 +94,75 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
+    ' J5: an exercise's notes are frozen and unfrozen, then Initial Edit shortens it to 3 bars and
+    ' puts the notes back on the new layout.
+    <Fact>
+    Public Sub FreezeUnfreezeAndInitialEdit()
+        OnUi(Sub()
+                 StartProgram()
+                 NewScore(Nothing, Sub(d) d.chkExercises.Checked = True)
+                 Key(fMain, Keys.X)
+                 Dim n As Integer = MaxNotesIndex
+                 Forms.frmBase.FreezeToolStripBtn.PerformClick()
+                 Assert.True(cNote.Locked(n))
+                 Assert.False(Score.UnLock)
+                 Forms.frmBase.FreezeToolStripBtn.PerformClick()
+                 Assert.False(cNote.Locked(n))
+                 WithDialog(Of dlgNew)(Sub() Forms.frmBase.EditToolStripBtn.PerformClick(),
+                                       Sub(d)
+                                           d.nudBars.Value = 3
+                                           d.OK_Button.PerformClick()
+                                       End Sub)
+                 Assert.Equal(3, Score.Bars)
+                 Assert.Equal(Score.AreaCount, collblPos.Count)
+                 Assert.True(cNote.Enabled(n))
+                 Assert.Equal(NotesAreaX(1), cNote.LocationX(n))
+                 Assert.Equal(10S, cNote.Position(n))
+             End Sub)
+    End Sub
+
+    ' J15: with Change key on, right-clicking a chord label offers the keys; choosing G major from
+    ' area 3 on changes the key there, shows it, and spells F as F sharp.
+    <Fact>
+    Public Sub ChangeKeyFromAnArea()
+        OnUi(Sub()
+                 StartProgram()
+                 NewScore(Nothing, Sub(d) d.chkChangeKey.Checked = True)
+                 Forms.frmBase.ChangekeyToolStripBtn.Checked = True
+                 Click(colChordLabel(3), 2, 2, MouseButtons.Right)
+                 Dim KeyBox As ComboBox = colKeyBox(3)
+                 Assert.True(KeyBox.Visible)
+                 Assert.Equal(10, KeyBox.Items.Count)
+                 KeyBox.SelectedIndex = 4
+                 Raise(KeyBox, "DropDownClosed", EventArgs.Empty)
+                 Assert.Equal({0S, 1S, 1S}, {Score.Tonality(2), Score.Tonality(3), Score.Tonality(Score.AreaCount)})
+                 Assert.True(CType(colKeyLabel(3), Label).Visible)
+                 Assert.Equal({77S, 78S}, {GetPitchNumber(49, False, 2), GetPitchNumber(49, False, 3)})
+             End Sub)
+    End Sub
+
+    ' J17: without chord assistance a chord label lists every chord; at level 1 only the chords
+    ' that the area's notes (C G E C) form. The menus set both levels.
+    <Fact>
+    Public Sub AssistantAndCorrectionLevels()
+        OnUi(Sub()
+                 StartProgram()
+                 NewScore()
+                 Forms.frmBase.NoAssistNToolStripMenuItem.PerformClick()
+                 Forms.frmBase.PackagePToolStripMenuItem.PerformClick()
+                 Assert.Equal({0D, 1D}, {Forms.frmBase.nudChordAssistant.Value, Forms.frmBase.nudCorrection.Value})
+                 Click(colChordLabel(1), 2, 2)
+                 Assert.Equal(colChords.Count + 1, CType(colChordBox(1), ChordBox).Items.Count)
+                 Forms.frmBase.LowLevelAssistLToolStripMenuItem.PerformClick()
+                 For Each VoiceKey In {({1, Keys.D1}), ({2, Keys.D5}), ({3, Keys.D3}), ({4, Keys.D8})}
+                     Forms.frmBase.Voice_Select(CShort(VoiceKey(0)))
+                     Key(fMain, CType(VoiceKey(1), Keys))
+                 Next
+                 Click(colChordLabel(1), 2, 2)
+                 Assert.Equal({"", fMessage.ChordName(1)}, CType(colChordBox(1), ChordBox).Items.Cast(Of String).ToArray())
+             End Sub)
+    End Sub
+
     ' J6: moving over an area and clicking the upper staff places a note at that staff position.
     <Fact>
     Public Sub MouseEntersANoteAtThePointedPitch()
