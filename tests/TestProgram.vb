@@ -52,6 +52,50 @@ Public Module TestProgram
         Started = True
     End Sub
 
+    ' Answers each message box that Action shows with the next of Answers (a button's text; the
+    ' first button when Answers run out); returns the messages' texts.
+    Public Function WithMessageBox(ByVal Action As Action, ByVal ParamArray Answers() As String) As List(Of String)
+        Dim Texts As New List(Of String)
+        Dim Watch As New Timer With {.Interval = 50}
+        AddHandler Watch.Tick, Sub()
+                                   For Each Open As Form In Application.OpenForms
+                                       If Open.GetType().Name = "MessageBoxForm" AndAlso Open.Visible AndAlso Open.Tag Is Nothing Then
+                                           Open.Tag = "answered"
+                                           Dim Answer As String = If(Texts.Count < Answers.Length, Answers(Texts.Count), "")
+                                           Texts.Add(CStr(Open.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Open)))
+                                           For Each Choice As Control In Open.Controls
+                                               If TypeOf Choice Is Button AndAlso (Answer = "" Or Choice.Text.Replace("&", "") = Answer) Then
+                                                   CType(Choice, Button).PerformClick()
+                                                   Exit For
+                                               End If
+                                           Next
+                                           Exit For
+                                       End If
+                                   Next
+                               End Sub
+        Watch.Start()
+        Action()
+        Watch.Dispose()
+        Return Texts
+    End Function
+
+    ' Lets the file dialog that Action shows be answered with Path.
+    Public Sub WithFileDialog(ByVal Dialog As FileDialog, ByVal Path As String, ByVal Action As Action)
+        Dim Part As Func(Of String, Control) = Function(Name) CType(GetType(FileDialog).GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Dialog), Control)
+        Dim Watch As New Timer With {.Interval = 50}
+        AddHandler Watch.Tick, Sub()
+                                   Dim Accept As Control = Part("openSaveButton")
+                                   If Accept.FindForm() IsNot Nothing AndAlso Accept.FindForm().Visible Then
+                                       Watch.Stop()
+                                       Part("fileNameComboBox").Text = Path
+                                       CType(Accept, Button).PerformClick()
+                                   End If
+                               End Sub
+        Watch.Start()
+        Action()
+        Watch.Dispose()
+    End Sub
+
     ' Makes a new score through dlgNew, opened by Action (by default the New menu item).
     Public Function NewScore(Optional ByVal Action As Action = Nothing, Optional ByVal Fill As Action(Of dlgNew) = Nothing) As dlgNew
         If Action Is Nothing Then Action = Sub() Forms.frmBase.ToolStripMenuItemNew.PerformClick()
@@ -60,7 +104,7 @@ Public Module TestProgram
                                      Sub(d)
                                          d.txtTitle.Text = "Test"
                                          d.txtCopyright.Text = "me"
-                                         d.txtID.Text = "T1"
+                                         d.txtID.Text = "Teacher1"
                                          If Fill IsNot Nothing Then Fill(d)
                                          d.OK_Button.PerformClick()
                                      End Sub)
