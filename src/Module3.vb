@@ -907,4 +907,154 @@ Public Module Module3
     End Sub
 #End Region
 
+
+#Region "Licence"
+    ' A file of a licensed product is workable only while IsLicense is True (frmIO.OpenFiles decides it).
+    Public IsLicense As Boolean
+    ' One item per product, in the order of EntryCollection: the product code when it is
+    ' registered on this machine, otherwise "".
+    Public colLiEntry As New Collection
+    ' The local (teacher) IDs read from DocFolderPath\LocalLi.txt.
+    Public colLocalEntry As New Collection
+
+    ' Product markers. A registered product stores Encryption(marker & volume serial) in its
+    ' <P>Entry setting. The three Vol.1 markers are the plain values of older versions that
+    ' frmBase.Update_CheckEntry looks for; each marker is the ID of the product's scores.
+    Public Const EncodeID1S As String = "OKEDAWAY"  'Vol.1 Standard
+    Public Const EncodeID1B As String = "NGROWING"  'Vol.1 Professional
+    Public Const EncodeID1E As String = "WNANDOUT"  'Vol.1 EX
+    Public Const EnCodeID2S As String = "EHIGHWAY"  'Vol.2 Standard
+    Public Const EnCodeID2B As String = "THETRUTH"  'Vol.2 Professional
+    Public Const EnCodeID2E As String = "OBESOSAD"  'Vol.2 EX
+    Public Const EnCodeID3 As String = "TOMBLUES"   'CE Light
+    Public Const EnCodeID4 As String = "TTLEWING"   'CE Light upgrade
+
+    Private Const EncryptionKey As String = "DeskTopHarmony2"
+
+    Private Declare Auto Function GetVolumeInformation Lib "kernel32.dll" _
+    (ByVal lpRootPathName As String, ByVal lpVolumeNameBuffer As System.Text.StringBuilder, _
+     ByVal nVolumeNameSize As Integer, ByRef lpVolumeSerialNumber As UInteger, _
+     ByRef lpMaximumComponentLength As UInteger, ByRef lpFileSystemFlags As UInteger, _
+     ByVal lpFileSystemNameBuffer As System.Text.StringBuilder, ByVal nFileSystemNameSize As Integer) As Boolean
+
+    ' Only the forms that frmRegist's boxes take: 16 characters whose 3rd and 6th are a product
+    ' code, or the older keys of 10 ("C…"), 11 ("D…") or 12 ("E…") characters.
+    Public Function IsLicensekey(ByVal Licensekey As String) As Boolean
+        If Licensekey Is Nothing Then Return False
+        Select Case Licensekey.Length
+            Case 16
+                Select Case Licensekey.Substring(2, 1) & Licensekey.Substring(5, 1)
+                    Case "DC", "DD", "DE", "DF", "DG", "DH", "EA", "EB"
+                        Return True
+                End Select
+            Case 10
+                Return Licensekey.StartsWith("C")
+            Case 11
+                Return Licensekey.StartsWith("D")
+            Case 12
+                Return Licensekey.StartsWith("E")
+        End Select
+        Return False
+    End Function
+
+    Public Function IsEntry(ByVal Code As String) As Boolean
+        If Code = "" Then Return False
+        For Each Entry As String In colLiEntry
+            If Entry = Code Then Return True
+        Next
+        Return False
+    End Function
+
+    ' Rebuilds colLiEntry from the stored entries; an entry counts only when it decodes to the
+    ' product's marker followed by this machine's volume serial.
+    Public Sub EntryCollection()
+        Dim CPU As String = CleanUpText(VolumeSerialNumber(), True)
+        colLiEntry.Clear()
+        With My.Settings
+            AddEntry("STD1", .Vol1STDEntry, EncodeID1S, CPU)
+            AddEntry("PRO1", .Vol1PROEntry, EncodeID1B, CPU)
+            AddEntry("EX1", .Vol1EXEntry, EncodeID1E, CPU)
+            AddEntry("STD2", .Vol2STDEntry, EnCodeID2S, CPU)
+            AddEntry("PRO2", .Vol2PROEntry, EnCodeID2B, CPU)
+            AddEntry("EX2", .Vol2EXEntry, EnCodeID2E, CPU)
+            AddEntry("CEL1", .CEL01Entry, EnCodeID3, CPU)
+            AddEntry("CEL2", .CEL02Entry, EnCodeID4, CPU)
+        End With
+    End Sub
+
+    Private Sub AddEntry(ByVal Code As String, ByVal Entry As String, ByVal EncodeID As String, ByVal CPU As String)
+        If Entry <> "" And Entry <> "Delete" AndAlso Encryption(Entry, True) = EncodeID & CPU Then
+            colLiEntry.Add(Code)
+        Else
+            colLiEntry.Add("")
+        End If
+    End Sub
+
+    ' The storage form of an entry: False encodes, True decodes. A check byte leads the data;
+    ' what does not decode to a valid text gives "".
+    Public Function Encryption(ByVal Text As String, ByVal IsDecode As Boolean) As String
+        Try
+            Dim Key() As Byte = System.Text.Encoding.UTF8.GetBytes(EncryptionKey)
+            Dim Data() As Byte
+            Dim Sum As Integer = 0
+            If IsDecode = False Then
+                Dim Plain() As Byte = System.Text.Encoding.UTF8.GetBytes(Text)
+                ReDim Data(Plain.Length)
+                For i As Integer = 0 To Plain.Length - 1
+                    Sum = (Sum + Plain(i)) Mod 256
+                    Data(i + 1) = Plain(i) Xor Key(i Mod Key.Length) Xor CByte((i * 29 + 7) Mod 256)
+                Next
+                Data(0) = CByte(Sum Xor &HA5)
+                Return Convert.ToBase64String(Data)
+            Else
+                Data = Convert.FromBase64String(Text)
+                If Data.Length = 0 Then Return ""
+                Dim Plain(Data.Length - 2) As Byte
+                For i As Integer = 0 To Plain.Length - 1
+                    Plain(i) = Data(i + 1) Xor Key(i Mod Key.Length) Xor CByte((i * 29 + 7) Mod 256)
+                    Sum = (Sum + Plain(i)) Mod 256
+                Next
+                Dim Decoded As String = System.Text.Encoding.UTF8.GetString(Plain)
+                If Data(0) <> CByte(Sum Xor &HA5) OrElse Encryption(Decoded, False) <> Text Then Return ""
+                Return Decoded
+            End If
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
+
+    ' The serial number of the system volume; on other systems than Windows the machine id of
+    ' the installation (/etc/machine-id). "" when there is none.
+    Public Function VolumeSerialNumber() As String
+        Try
+            If Environment.OSVersion.Platform = PlatformID.Win32NT Then
+                Dim Serial As UInteger, MaxLength As UInteger, Flags As UInteger
+                If GetVolumeInformation(Path.GetPathRoot(Environment.SystemDirectory), Nothing, 0, Serial, MaxLength, Flags, Nothing, 0) Then
+                    Return Serial.ToString("X8")
+                End If
+            ElseIf File.Exists("/etc/machine-id") Then
+                Return File.ReadAllText("/etc/machine-id").Trim
+            End If
+        Catch ex As Exception
+        End Try
+        Return ""
+    End Function
+
+    ' Keeps only the letters and digits (drops spaces, NULs and marks such as "-"); Flag upper-cases them.
+    Public Function CleanUpText(ByVal Text As String, ByVal Flag As Boolean) As String
+        Dim NewText As String = ""
+        If Text Is Nothing Then Return NewText
+        For Each c As Char In Text
+            If Char.IsLetterOrDigit(c) Then NewText &= c
+        Next
+        If Flag Then NewText = NewText.ToUpper
+        Return NewText
+    End Function
+
+    ' The creator of a score is the user when its copyright is the user's creator ID.
+    Public Function CreatorsID(ByVal Copyright As String) As Boolean
+        Return Copyright <> "" And User.Copyright <> "" And Copyright = User.Copyright
+    End Function
+#End Region
+
 End Module

@@ -19,7 +19,8 @@ Public Class FileTests
                  Box.SelectedIndex = 1
                  Raise(Box, "DropDownClosed", EventArgs.Empty)
                  Dim Path As String = TempScore("Saved.hmn")
-                 WithFileDialog(fIO.SaveFileDialog1, Path, Sub() Forms.frmBase.ToolStripMenuItemSaveAs.PerformClick())
+                 ' An earlier exercise may have left the Freeze button up: its question is answered OK.
+                 WithMessageBox(Sub() WithFileDialog(fIO.SaveFileDialog1, Path, Sub() Forms.frmBase.ToolStripMenuItemSaveAs.PerformClick()), "OK")
                  Assert.True(IO.File.Exists(Path))
                  Dim Messages = WithMessageBox(Sub() fIO.OpenFiles(Path))
                  Assert.Equal({fMessage.StringWord(326)}, Messages.ToArray())

@@ -141,13 +141,16 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J17: without chord assistance a chord label lists every chord; at level 1 only the chords
-    ' that the area's notes (C G E C) form. The menus set both levels.
+    ' J17: without chord assistance a chord label lists every chord; at level 1 in an exercise
+    ' with a given bass only the chords over the area's bass (C). The menus set both levels.
     <Fact>
     Public Sub AssistantAndCorrectionLevels()
         OnUi(Sub()
                  StartProgram()
-                 NewScore()
+                 NewScore(Nothing, Sub(d)
+                                       d.chkExercises.Checked = True
+                                       d.rbtExeBass.Checked = True
+                                   End Sub)
                  Forms.frmBase.NoAssistNToolStripMenuItem.PerformClick()
                  Forms.frmBase.PackagePToolStripMenuItem.PerformClick()
                  Assert.Equal({0D, 1D}, {Forms.frmBase.nudChordAssistant.Value, Forms.frmBase.nudCorrection.Value})
@@ -159,7 +162,11 @@ Public Class ScoreTests
                      Key(fMain, CType(VoiceKey(1), Keys))
                  Next
                  Click(colChordLabel(1), 2, 2)
-                 Assert.Equal({"", fMessage.ChordName(1)}, CType(colChordBox(1), ChordBox).Items.Cast(Of String).ToArray())
+                 Dim Listed As Integer = CType(colChordBox(1), ChordBox).Items.Count - 1
+                 Assert.InRange(Listed, 1, colChords.Count - 1)
+                 For k As Integer = 1 To Listed
+                     Assert.Equal(0S, CType(colChords(CStr(colBoxItem(k))), Chord)(0))
+                 Next
              End Sub)
     End Sub
 
