@@ -515,11 +515,11 @@ Public Module Module3
         Return 0
     End Function
 
-    ' The pitch of the voice's note starting in the area, leaving out the note being moved.
+    ' The pitch of the voice's note starting in the area.
     Private Function VoicePitch(ByVal Area As Integer, ByVal Voice As Short) As Short
         Dim i As Integer
         For i = 1 To colNotes.Count
-            If cNote.Enabled(i) And cNote(i) = Area And cNote.Voice(i) = Voice And i <> CurNoteIndex And i <> mClickIndex Then
+            If cNote.Enabled(i) And cNote(i) = Area And cNote.Voice(i) = Voice Then
                 Return cNote.PitchNumber(i)
             End If
         Next
@@ -556,7 +556,7 @@ Public Module Module3
         Dim i As Integer
         Dim Pitch As Short = GetPitchNumber(Position, False, Area)
         For i = 1 To colNotes.Count
-            If cNote.Enabled(i) And cNote(i) = Area And i <> CurNoteIndex And i <> mClickIndex Then
+            If cNote.Enabled(i) And cNote(i) = Area Then
                 If Position < 35 And cNote.Position(i) >= 35 And cNote.PitchNumber(i) < Pitch Then Return True
                 If Position >= 35 And cNote.Position(i) < 35 And cNote.PitchNumber(i) > Pitch Then Return True
             End If

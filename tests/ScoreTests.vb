@@ -170,6 +170,23 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
+    ' The placement rules: a soprano key below the soprano's range enters nothing, and a mouse note
+    ' that would be an alto above the soprano is refused with its message.
+    <Fact>
+    Public Sub PlacementRulesRefuseBadNotes()
+        OnUi(Sub()
+                 StartProgram()
+                 NewScore()
+                 SopranoKey(Keys.A)
+                 Assert.Equal(0, colNotes.Count)
+                 SopranoKey(Keys.D5)
+                 Forms.frmBase.FinishKeyPress()
+                 MouseNote(1, 45)
+                 Assert.Equal(1, colNotes.Count)
+                 Assert.Equal(fMessage.StringWord(204), Forms.frmBase.lblMessage.Text)
+             End Sub)
+    End Sub
+
     ' J6: moving over an area and clicking the upper staff places a note at that staff position.
     <Fact>
     Public Sub MouseEntersANoteAtThePointedPitch()
