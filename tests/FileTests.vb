@@ -5,13 +5,13 @@ Public Class FileTests
         Return IO.Path.Combine(Folder, Name)
     End Function
 
-    ' J21 and J19: a score saved with Save As opens again with its note and chord label; an
+    ' J21, J24 and J19: a score saved with Save As opens again with its note and chord label; an
     ' unknown ID makes it unlicensed, with message 326 and the Add License link.
     <Fact>
     Public Sub SaveAsThenOpenRestoresTheScore()
         OnUi(Sub()
                  StartProgram()
-                 NewScore(Nothing, Sub(d) d.chkExercises.Checked = False)
+                 NewScore(Nothing, Sub(d) d.chkExercises.Checked = True)
                  Forms.frmBase.SopranoToolStripButton.PerformClick()
                  Key(fMain, Keys.D5)
                  Dim Box As ChordBox = colChordBox(1)
@@ -19,9 +19,12 @@ Public Class FileTests
                  Box.SelectedIndex = 1
                  Raise(Box, "DropDownClosed", EventArgs.Empty)
                  Dim Path As String = TempScore("Saved.hmn")
-                 ' An earlier exercise may have left the Freeze button up: its question is answered OK.
+                 ' The question whether to save unfrozen notes is answered OK.
                  WithMessageBox(Sub() WithFileDialog(fIO.SaveFileDialog1, Path, Sub() Forms.frmBase.ToolStripMenuItemSaveAs.PerformClick()), "OK")
                  Assert.True(IO.File.Exists(Path))
+                 ' J24: the saved exercise gets its panel in the chosen work folder.
+                 fIO.SetWorkFolder(IO.Path.GetDirectoryName(Path))
+                 Assert.Equal({Path}, fIO.pnlBase.Controls.Cast(Of Control).Select(Function(c) CStr(c.Tag)).ToArray())
                  Dim Messages = WithMessageBox(Sub() fIO.OpenFiles(Path))
                  Assert.Equal({fMessage.StringWord(326)}, Messages.ToArray())
                  Assert.Equal({1, 67}, {cNote(1), CInt(cNote.PitchNumber(1))})
