@@ -372,6 +372,7 @@ Partial Public Class frmBase
     ''' </summary>
     Private Sub VerCheck()
         Dim Path As String = DocFolderPath & "\Exercises"
+        Dim TempVer(4) As Integer
         With fMessage
             Try
                 Me.Cursor = Cursors.WaitCursor
@@ -388,7 +389,6 @@ Partial Public Class frmBase
                         ' The version file must hold five integer lines and then the message line.
                         ' A non-numeric line makes CInt throw, and the handler below shows that in
                         ' lblMessage.
-                        Dim TempVer(4) As Integer
                         Dim OFile As New System.IO.StreamReader(myFilePath, System.Text.Encoding.Default)
                         Dim i As Integer
                         For i = 0 To 4
@@ -479,6 +479,12 @@ Partial Public Class frmBase
                     End If
                 Else
                     fIO.ToolStripbtnFolder.ToolTipText = .StringWord(213)
+                End If
+                ' The fifth number of the version file is the exercise version on the server.
+                If TempVer(4) > My.Settings.ExercisesVersion Then
+                    Dim fDownload As New frmDownload
+                    fDownload.Tag = TempVer(4)
+                    fDownload.ShowDialog(Me)
                 End If
             Catch ex As Exception
                 lblMessage.Text = ex.Message
