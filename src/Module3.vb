@@ -289,11 +289,7 @@ Public Module Module3
     End Sub
 
     Public Function GetPitchNumber(ByVal Position As Short, ByVal IsDefault As Boolean, ByVal Area As Integer) As Short
-        If IsDefault Then
-            Return KeyPitch(StepOf(Position), 0)
-        Else
-            Return KeyPitch(StepOf(Position), TonalityOf(Area))
-        End If
+        Return KeyPitch(StepOf(Position), If(IsDefault, 0S, TonalityOf(Area)))
     End Function
 
     Public Function GetScoreY(ByVal GetPoint As Short, ByVal Steps As Short, Optional ByVal Flag As Boolean = False) As Single

@@ -5,18 +5,15 @@ Public Class ChordTests
     ' File > New with only the chords tagged Tags checked in dlgNew's chord tree (C major).
     Private Sub NewExercise(ByVal ParamArray Tags() As String)
         StartProgram()
-        WithDialog(Of dlgNew)(Sub() Forms.frmBase.ToolStripMenuItemNew.PerformClick(),
-                              Sub(d)
-                                  d.txtTitle.Text = "Chords" : d.txtCopyright.Text = "me" : d.txtID.Text = "T1"
-                                  For Each Category As TreeNode In d.trvChord.Nodes
-                                      For Each Group As TreeNode In Category.Nodes
-                                          For Each Leaf As TreeNode In Group.Nodes
-                                              Leaf.Checked = Array.IndexOf(Tags, CStr(Leaf.Tag)) >= 0
-                                          Next
+        NewScore(Nothing, Sub(d)
+                              For Each Category As TreeNode In d.trvChord.Nodes
+                                  For Each Group As TreeNode In Category.Nodes
+                                      For Each Leaf As TreeNode In Group.Nodes
+                                          Leaf.Checked = Array.IndexOf(Tags, CStr(Leaf.Tag)) >= 0
                                       Next
                                   Next
-                                  d.OK_Button.PerformClick()
-                              End Sub)
+                              Next
+                          End Sub)
     End Sub
 
     ' J4/J14: the checked chords are loaded and listed in the chord window's tree; clicking one
