@@ -86,13 +86,16 @@ Public Class ChordTests
     ' pitch classes of the harmonic minor, and numbers the table lacks are refused.
     <Fact>
     Public Sub LoadAddsMinorChordsAndRefusesUndefinedNumbers()
-        colChords.Clear()
-        Assert.True(cChord.Load(1014))
-        Dim V As Chord = colChords("1014")
-        Assert.Equal({11S, 7S, 11S, 2S, -1S}, {V(0), V(1), V(3), V(5), V(7)})
-        Assert.Equal({"V/3", "G", "", "B"}, {V.Name, V.ChordName1, V.ChordName2, V.ChordName3})
-        Assert.False(cChord.Load(6))
-        Assert.False(cChord.Load(131))
-        Assert.Equal(1, colChords.Count)
+        OnUi(Sub()
+                 StartProgram()
+                 colChords.Clear()
+                 Assert.True(cChord.Load(1014))
+                 Dim V As Chord = colChords("1014")
+                 Assert.Equal({11S, 7S, 11S, 2S, -1S}, {V(0), V(1), V(3), V(5), V(7)})
+                 Assert.Equal({"V/3", "G", "", "B"}, {V.Name, V.ChordName1, V.ChordName2, V.ChordName3})
+                 Assert.False(cChord.Load(6))
+                 Assert.False(cChord.Load(131))
+                 Assert.Equal(1, colChords.Count)
+             End Sub)
     End Sub
 End Class

@@ -1,125 +1,118 @@
 Public Class LicenceTests
-  ' The header that frmIO.OpenFiles reads before the score (frmIO.ApplicationInfomation).
-  Private Structure AppHeader
-    Dim ProductName As String
-    Dim ProductVersion As Integer
-    Dim FileVersion As Integer
-  End Structure
+    ' The header that frmIO.OpenFiles reads before the score (frmIO.ApplicationInfomation).
+    Private Structure AppHeader
+        Dim ProductName As String
+        Dim ProductVersion As Integer
+        Dim FileVersion As Integer
+    End Structure
 
-  ' Answers every message box that opens on this thread while Action runs; returns their texts.
-  Private Shared Function Messages(ByVal Action As Action) As List(Of String)
-    Dim Texts As New List(Of String)
-    Dim t As New Timer With {.Interval = 200}
-    AddHandler t.Tick, Sub()
-                         For Each f As Form In Application.OpenForms
-                           If f.GetType.Name = "MessageBoxForm" Then
-                             Texts.Add(CStr(f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
-                             f.Close()
-                             Exit For
-                           End If
-                         Next
-                       End Sub
-    t.Start()
-    Try
-      Action()
-    Finally
-      t.Dispose()
-    End Try
-    Return Texts
-  End Function
+    ' Writes a score with this ID as frmIO saves it and opens it through frmIO.OpenFiles.
+    Private Shared Function OpenScore(ByVal ID As String) As List(Of String)
+        Dim FileName As String = IO.Path.Combine(IO.Path.GetTempPath(), "licence_test.hmn")
+        Dim Header As New AppHeader With {.ProductName = "DeskTopHarmony", .ProductVersion = 2, .FileVersion = 1}
+        Dim Own As New ScoreData With {.ID = ID, .Title = "own", .IsBase = {True}, .IsMinor = {False}, .Tonality = {0}}
+        Dim FileNo As Integer = FreeFile()
+        FileOpen(FileNo, FileName, OpenMode.Binary, OpenAccess.Write)
+        FilePut(FileNo, Header)
+        FilePut(FileNo, Own)
+        For i As Integer = 1 To 5
+            FilePut(FileNo, 0)
+        Next
+        FileClose(FileNo)
+        EntryCollection()
+        OpenScore = WithMessageBox(Sub() fIO.OpenFiles(FileName))
+        IO.File.Delete(FileName)
+    End Function
 
-  ' Writes a score with this ID as frmIO saves it and opens it through frmIO.OpenFiles.
-  Private Shared Function OpenScore(ByVal ID As String) As List(Of String)
-    Dim FileName As String = IO.Path.Combine(IO.Path.GetTempPath(), "licence_test.hmn")
-    Dim Header As New AppHeader With {.ProductName = "DeskTopHarmony", .ProductVersion = 2, .FileVersion = 1}
-    Dim Own As New ScoreData With {.ID = ID, .Title = "own", .IsBase = {True}, .IsMinor = {False}, .Tonality = {0}}
-    Dim FileNo As Integer = FreeFile()
-    FileOpen(FileNo, FileName, OpenMode.Binary, OpenAccess.Write)
-    FilePut(FileNo, Header)
-    FilePut(FileNo, Own)
-    For i As Integer = 1 To 5
-      FilePut(FileNo, 0)
-    Next
-    FileClose(FileNo)
-    EntryCollection()
-    OpenScore = Messages(Sub() fIO.OpenFiles(FileName))
-    IO.File.Delete(FileName)
-  End Function
+    ' J19: a score of one's own with an unknown ID opens unlicensed, with the Add License link,
+    ' and Play is refused with its message.
+    <Fact>
+    Public Sub J19_UnknownIDOpensUnlicensedAndRefusesPlay()
+        OnUi(Sub()
+                 StartProgram()
+                 Dim Shown As List(Of String) = OpenScore("MYOWNSCORE")
+                 Assert.Equal("MYOWNSCORE", Score.ID)
+                 Assert.False(IsLicense)
+                 Assert.Equal({fMessage.StringWord(326)}, Shown.ToArray)
+                 Assert.True(fBase.lblAddLicense.Available)
+                 Assert.Equal({fMessage.StringWord(338)}, WithMessageBox(Sub() fControl.Play_Music(1)).ToArray)
+             End Sub)
+    End Sub
 
-  ' J19: a score of one's own with an unknown ID opens unlicensed, with the Add License link,
-  ' and Play is refused with its message.
-  <Fact>
-  Public Sub J19_UnknownIDOpensUnlicensedAndRefusesPlay()
-    Dim Shown As List(Of String) = OpenScore("MYOWNSCORE")
-    Assert.Equal("MYOWNSCORE", Score.ID)
-    Assert.False(IsLicense)
-    Assert.Equal({fMessage.StringWord(326)}, Shown.ToArray)
-    Assert.True(fBase.lblAddLicense.Available)
-    Assert.Equal({fMessage.StringWord(338)}, Messages(Sub() fControl.Play_Music(1)).ToArray)
-  End Sub
+    ' A local ID listed in LocalLi.txt needs some product registered here; a product score needs
+    ' its entry on this volume, not only a key of the right form.
+    <Theory>
+    <InlineData("User_T1")>
+    <InlineData("OKEDAWAY")>
+    Public Sub ScoreWithoutEntryOnThisVolumeStaysUnlicensed(ByVal ID As String)
+        OnUi(Sub()
+                 StartProgram()
+                 With DeskTopHarmony2._00.My.MySettings.Default
+                     .Vol1STDLicense = "12D45D7890ABCDEF"
+                     .Vol1STDEntry = Encryption(EncodeID1S & "0123ABCD", False)
+                     colLocalEntry.Add("T1", "T1")
+                     Try
+                         Assert.Empty(OpenScore(ID))
+                         Assert.False(IsLicense)
+                     Finally
+                         colLocalEntry.Remove("T1")
+                         .Vol1STDLicense = ""
+                         .Vol1STDEntry = ""
+                     End Try
+                 End With
+             End Sub)
+    End Sub
 
-  ' A local ID listed in LocalLi.txt needs some product registered here; a product score needs
-  ' its entry on this volume, not only a key of the right form.
-  <Theory>
-  <InlineData("User_T1")>
-  <InlineData("OKEDAWAY")>
-  Public Sub ScoreWithoutEntryOnThisVolumeStaysUnlicensed(ByVal ID As String)
-    With DeskTopHarmony2._00.My.MySettings.Default
-      .Vol1STDLicense = "12D45D7890ABCDEF"
-      .Vol1STDEntry = Encryption(EncodeID1S & "0123ABCD", False)
-      colLocalEntry.Add("T1", "T1")
-      Try
-        Assert.Empty(OpenScore(ID))
-        Assert.False(IsLicense)
-      Finally
-        colLocalEntry.Remove("T1")
-        .Vol1STDLicense = ""
-        .Vol1STDEntry = ""
-      End Try
-    End With
-  End Sub
+    ' J30: only keys of the forms frmRegist's boxes take pass the key check.
+    <Fact>
+    Public Sub J30_KeyCheckTakesOnlyTheFormsOfTheBoxes()
+        OnUi(Sub()
+                 StartProgram()
+                 Assert.False(IsLicensekey(""))
+                 Assert.False(IsLicensekey("ABCDEFGHIJKLMNOP"))   'product code "CF"
+                 Assert.False(IsLicensekey("C12345678"))          'one short of the 10-character form
+                 Assert.True(IsLicensekey("12D45D7890ABCDEF"))    'product code "DD" (Vol.1 Standard)
+                 Assert.True(IsLicensekey("E12345678901"))
+             End Sub)
+    End Sub
 
-  ' J30: only keys of the forms frmRegist's boxes take pass the key check.
-  <Fact>
-  Public Sub J30_KeyCheckTakesOnlyTheFormsOfTheBoxes()
-    Assert.False(IsLicensekey(""))
-    Assert.False(IsLicensekey("ABCDEFGHIJKLMNOP"))   'product code "CF"
-    Assert.False(IsLicensekey("C12345678"))          'one short of the 10-character form
-    Assert.True(IsLicensekey("12D45D7890ABCDEF"))    'product code "DD" (Vol.1 Standard)
-    Assert.True(IsLicensekey("E12345678901"))
-  End Sub
+    ' J30: Register with a well-formed key goes to the registration page, which answers nothing
+    ' here, so the page never says "complete" and nothing is stored.
+    <Fact>
+    Public Sub J30_WellFormedKeyIsNotRegisteredWithoutTheServer()
+        OnUi(Sub()
+                 StartProgram()
+                 DeskTopHarmony2._00.My.MySettings.Default.Vol1STDEntry = ""
+                 DeskTopHarmony2._00.My.MySettings.Default.Vol1STDLicense = ""
+                 Using f As New frmRegist With {.Tag = ""}
+                     f.Show()
+                     f.txtID1.Text = "12D4" : f.txtID2.Text = "5D78" : f.txtID3.Text = "90AB" : f.txtID4.Text = "CDEF"
+                     Assert.Empty(WithMessageBox(Sub() f.btnEntry.PerformClick()))
+                     Assert.True(f.pnlEntry.Visible)
+                     Assert.Equal("Cancel", f.btnFinish.Tag)
+                 End Using
+                 EntryCollection()
+                 Assert.Equal("", DeskTopHarmony2._00.My.MySettings.Default.Vol1STDEntry)
+                 Assert.Equal("", DeskTopHarmony2._00.My.MySettings.Default.Vol1STDLicense)
+                 Assert.False(IsEntry("STD1"))
+             End Sub)
+    End Sub
 
-  ' J30: Register with a well-formed key goes to the registration page, which answers nothing
-  ' here, so the page never says "complete" and nothing is stored.
-  <Fact>
-  Public Sub J30_WellFormedKeyIsNotRegisteredWithoutTheServer()
-    DeskTopHarmony2._00.My.MySettings.Default.Vol1STDEntry = ""
-    DeskTopHarmony2._00.My.MySettings.Default.Vol1STDLicense = ""
-    Using f As New frmRegist With {.Tag = ""}
-      f.Show()
-      f.txtID1.Text = "12D4" : f.txtID2.Text = "5D78" : f.txtID3.Text = "90AB" : f.txtID4.Text = "CDEF"
-      Assert.Empty(Messages(Sub() f.btnEntry.PerformClick()))
-      Assert.True(f.pnlEntry.Visible)
-      Assert.Equal("Cancel", f.btnFinish.Tag)
-    End Using
-    EntryCollection()
-    Assert.Equal("", DeskTopHarmony2._00.My.MySettings.Default.Vol1STDEntry)
-    Assert.Equal("", DeskTopHarmony2._00.My.MySettings.Default.Vol1STDLicense)
-    Assert.False(IsEntry("STD1"))
-  End Sub
-
-  ' J30: "Delete", an empty entry, the plain old marker and an entry of another volume count
-  ' as not registered.
-  <Theory>
-  <InlineData("Delete")>
-  <InlineData("")>
-  <InlineData("OKEDAWAY")>
-  <InlineData("other volume")>
-  Public Sub J30_EntryOfNoOrAnotherVolumeIsNotRegistered(ByVal Entry As String)
-    If Entry = "other volume" Then Entry = Encryption(EncodeID1S & "0123ABCD", False)
-    DeskTopHarmony2._00.My.MySettings.Default.Vol1STDEntry = Entry
-    EntryCollection()
-    Assert.False(IsEntry("STD1"))
-    DeskTopHarmony2._00.My.MySettings.Default.Vol1STDEntry = ""
-  End Sub
+    ' J30: "Delete", an empty entry, the plain old marker and an entry of another volume count
+    ' as not registered.
+    <Theory>
+    <InlineData("Delete")>
+    <InlineData("")>
+    <InlineData("OKEDAWAY")>
+    <InlineData("other volume")>
+    Public Sub J30_EntryOfNoOrAnotherVolumeIsNotRegistered(ByVal Entry As String)
+        OnUi(Sub()
+                 StartProgram()
+                 If Entry = "other volume" Then Entry = Encryption(EncodeID1S & "0123ABCD", False)
+                 DeskTopHarmony2._00.My.MySettings.Default.Vol1STDEntry = Entry
+                 EntryCollection()
+                 Assert.False(IsEntry("STD1"))
+                 DeskTopHarmony2._00.My.MySettings.Default.Vol1STDEntry = ""
+             End Sub)
+    End Sub
 End Class

@@ -31,6 +31,7 @@ Public Class MessageTests
     <Fact>
     Public Sub FileDialogsTakeTheFilter()
         OnUi(Sub()
+                 StartProgram()
                  fIO.OpenFileDialog1.Filter = fMessage.StringWord(110)
                  fIO.SaveFileDialog1.Filter = fMessage.StringWord(110)
                  Assert.Equal("*.hmn", fIO.SaveFileDialog1.Filter.Split("|"c)(1))

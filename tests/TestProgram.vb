@@ -31,7 +31,14 @@ Public Module TestProgram
                          Done.Set()
                      End Try
                  End Sub)
-        Done.Wait()
+        ' A window that no answer reaches would hold the UI thread: name what is open.
+        If Not Done.Wait(TimeSpan.FromSeconds(60)) Then
+            Dim Open As New List(Of String)
+            For Each Window As Form In Application.OpenForms
+                If Window.Visible Then Open.Add(Window.GetType().Name & " """ & Window.Text & """")
+            Next
+            Throw New TimeoutException("Still open: " & String.Join(", ", Open))
+        End If
         If Failure IsNot Nothing Then Throw New Exception(Failure.ToString, Failure)
     End Sub
 
