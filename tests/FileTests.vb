@@ -36,4 +36,39 @@ Public Class FileTests
                  Assert.True(IO.File.Exists(Path))
              End Sub)
     End Sub
+
+    ' A record of frmIO's old (.hm) format with the given fields set, written as FilePut writes it.
+    Private Function OldRecord(ByVal TypeName As String, ByVal ParamArray Fields() As Object) As ValueType
+        Dim Record As ValueType = Activator.CreateInstance(GetType(frmIO).GetNestedType(TypeName, Reflection.BindingFlags.NonPublic))
+        For i As Integer = 0 To Fields.Length - 1 Step 2
+            Record.GetType().GetField(CStr(Fields(i))).SetValue(Record, Fields(i + 1))
+        Next
+        Return Record
+    End Function
+
+    ' J20: File > Open takes an old .hm file: its bars, note and chord label come in, and the
+    ' old-file panel of dlgNew finishes the import.
+    <Fact>
+    Public Sub OldHmFileIsImported()
+        OnUi(Sub()
+                 StartProgram()
+                 SetEdit(False)
+                 Dim Path As String = TempScore("Old.hm")
+                 Dim FileNo As Integer = FreeFile()
+                 FileOpen(FileNo, Path, OpenMode.Binary, OpenAccess.Write)
+                 FilePut(FileNo, OldRecord("OldFileCheck", "AppTitle", "DeskTopHarmony", "FileVersion", 2S))
+                 FilePut(FileNo, OldRecord("OldScoreData", "Bars", 4S, "ChordCount", 2S, "TimeChild", 4S, "TimeMother", 4S, "EXName", "Old"))
+                 ' A quarter note (old duration 4) on C4 of the upper staff at beat 1, then that beat's chord.
+                 FilePut(FileNo, OldRecord("OldNoteProperty", "LabelType", 0S, "AbsTime", 1S, "AbsNoteNum", 20S, "StdNoteNum", 60S, "Caption", "Q", "Tag", "N4", "Visible", True))
+                 FilePut(FileNo, OldRecord("OldNoteProperty", "LabelType", 2S, "Tag", "N0001"))
+                 FileClose(FileNo)
+                 Assert.Equal(New String() {}, WithMessageBox(Sub() WithFileDialog(fIO.OpenFileDialog1, Path, Sub() Forms.frmBase.ToolStripMenuItemOpen.PerformClick())).ToArray())
+                 Assert.Equal({"Old", fMessage.StringWord(316)}, {Score.Title, Forms.frmBase.lblMessage.Text})
+                 Assert.Equal({1, 39, 60, 16}, {cNote(1), CInt(cNote.Position(1)), CInt(cNote.PitchNumber(1)), Score.AreaCount})
+                 Assert.Equal(fMessage.ChordName(1), CType(colChordLabel(1), ChordLabel).Text)
+                 Dim Panel As dlgNew = Application.OpenForms.OfType(Of dlgNew).Single(Function(d) d.pnlOldFile.Visible)
+                 Panel.btnOK.PerformClick()
+                 Assert.False(Panel.Visible)
+             End Sub)
+    End Sub
 End Class
