@@ -137,13 +137,21 @@ Public Module TestProgram
     ' Lets Answer handle the next modal dialog of type T that Action opens, then returns.
     Public Function WithDialog(Of T As Form)(ByVal Action As Action, ByVal Answer As Action(Of T)) As T
         Dim Seen As T = Nothing
+        WithForm(Function(Open) TypeOf Open Is T, Action, Sub(Open)
+                                                             Seen = CType(Open, T)
+                                                             Answer(Seen)
+                                                         End Sub)
+        Return Seen
+    End Function
+
+    ' Lets Answer handle the next visible window that Match picks while Action runs.
+    Public Sub WithForm(ByVal Match As Func(Of Form, Boolean), ByVal Action As Action, ByVal Answer As Action(Of Form))
         Dim Watch As New Timer With {.Interval = 50}
         AddHandler Watch.Tick, Sub()
                                    For Each Open As Form In Application.OpenForms
-                                       If TypeOf Open Is T AndAlso Open.Visible Then
+                                       If Match(Open) AndAlso Open.Visible Then
                                            Watch.Stop()
-                                           Seen = CType(Open, T)
-                                           Answer(Seen)
+                                           Answer(Open)
                                            Exit For
                                        End If
                                    Next
@@ -151,6 +159,5 @@ Public Module TestProgram
         Watch.Start()
         Action()
         Watch.Dispose()
-        Return Seen
-    End Function
+    End Sub
 End Module
