@@ -12,12 +12,7 @@ Public Class OptionTests
                                               d.OK_Button.PerformClick()
                                           End Sub)
                  Assert.Equal(0S, User.LanguageMusical)
-                 Forms.frmBase.SaveConfig()
-                 Dim Saved As UserData
-                 Dim FileNo As Integer = FreeFile()
-                 FileOpen(FileNo, Application.UserAppDataPath & "\User2.cfg", OpenMode.Binary, OpenAccess.Read)
-                 FileGet(FileNo, Saved)
-                 FileClose(FileNo)
+                 Dim Saved As UserData = SavedUser()
                  Assert.Equal({"Teacher", "0"}, {Saved.Copyright, CStr(Saved.LanguageMusical)})
                  User.LanguageMusical = 1
              End Sub)

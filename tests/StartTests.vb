@@ -22,12 +22,7 @@ Public Class StartTests
                                              f.chkNoStart.Checked = True
                                              f.btnClose.PerformClick()
                                          End Sub)
-                 Forms.frmBase.SaveConfig()
-                 Dim Saved As UserData
-                 Dim FileNo As Integer = FreeFile()
-                 FileOpen(FileNo, Application.UserAppDataPath & "\User2.cfg", OpenMode.Binary, OpenAccess.Read)
-                 FileGet(FileNo, Saved)
-                 FileClose(FileNo)
+                 Dim Saved As UserData = SavedUser()
                  Assert.True(Saved.NoStartUp And Saved.NoHowToDisplay)
              End Sub)
     End Sub

@@ -89,19 +89,23 @@ Public Module TestProgram
     ' Lets the file dialog that Action shows be answered with Path.
     Public Sub WithFileDialog(ByVal Dialog As FileDialog, ByVal Path As String, ByVal Action As Action)
         Dim Part As Func(Of String, Control) = Function(Name) CType(GetType(FileDialog).GetField(Name, BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(Dialog), Control)
-        Dim Watch As New Timer With {.Interval = 50}
-        AddHandler Watch.Tick, Sub()
-                                   Dim Accept As Control = Part("openSaveButton")
-                                   If Accept.FindForm() IsNot Nothing AndAlso Accept.FindForm().Visible Then
-                                       Watch.Stop()
-                                       Part("fileNameComboBox").Text = Path
-                                       CType(Accept, Button).PerformClick()
-                                   End If
-                               End Sub
-        Watch.Start()
-        Action()
-        Watch.Dispose()
+        WithForm(Function(Open) Open Is Part("openSaveButton").FindForm(), Action,
+                 Sub(Open)
+                     Part("fileNameComboBox").Text = Path
+                     CType(Part("openSaveButton"), Button).PerformClick()
+                 End Sub)
     End Sub
+
+    ' Saves the options as the program does on exit and reads User2.cfg back.
+    Public Function SavedUser() As UserData
+        Forms.frmBase.SaveConfig()
+        Dim Saved As New UserData
+        Dim FileNo As Integer = FreeFile()
+        FileOpen(FileNo, Application.UserAppDataPath & "\User2.cfg", OpenMode.Binary, OpenAccess.Read)
+        FileGet(FileNo, Saved)
+        FileClose(FileNo)
+        Return Saved
+    End Function
 
     ' Makes a new score through dlgNew, opened by Action (by default the New menu item).
     Public Function NewScore(Optional ByVal Action As Action = Nothing, Optional ByVal Fill As Action(Of dlgNew) = Nothing) As dlgNew
