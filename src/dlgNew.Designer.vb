@@ -331,6 +331,7 @@ Partial Class dlgNew
         '
         'pnlOldFile
         '
+        Me.pnlOldFile.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.pnlOldFile.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.pnlOldFile.Controls.Add(Me.btnOK)
         Me.pnlOldFile.Location = New System.Drawing.Point(216, 665)

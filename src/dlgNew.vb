@@ -1037,7 +1037,9 @@ Public Class dlgNew
 
         btnHide.Visible = fIndicator.btnMore.Visible
         ' At 600 the form hides grpProduct; btnHide_Click grows it to 730 to show the group.
-        Me.Height = 600
+        ' Both are heights at the designer's scale (AutoScaleDimensions 6 x 12): they follow the
+        ' scale that the controls were given for the font here.
+        Me.Height = 600 * CurrentAutoScaleDimensions.Height / 12
 
         If pnlOldFile.Visible Then '起動時はこっちのルートに入る
             txtTitle.Text = Score.Title
@@ -1637,13 +1639,13 @@ Public Class dlgNew
                 ' Going from 600 to 730 in steps of 2 is 66 height changes. The group is shown
                 ' only after the form has grown, and hidden before it shrinks.
                 For i As Integer = 600 To 730 Step 2
-                    .Height = i
+                    .Height = i * .CurrentAutoScaleDimensions.Height / 12
                 Next
                 grpProduct.Visible = True
             Else
                 grpProduct.Visible = False
-                For i As Integer = .Height To 600 Step -2
-                    .Height = i
+                For i As Integer = .Height * 12 / .CurrentAutoScaleDimensions.Height To 600 Step -2
+                    .Height = i * .CurrentAutoScaleDimensions.Height / 12
                 Next
             End If
 

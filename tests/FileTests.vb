@@ -67,6 +67,7 @@ Public Class FileTests
                  Assert.Equal({1, 39, 60, 16}, {cNote(1), CInt(cNote.Position(1)), CInt(cNote.PitchNumber(1)), Score.AreaCount})
                  Assert.Equal(fMessage.ChordName(1), CType(colChordLabel(1), ChordLabel).Text)
                  Dim Panel As dlgNew = Application.OpenForms.OfType(Of dlgNew).Single(Function(d) d.pnlOldFile.Visible)
+                 Assert.Empty(OutsideOf(Panel, Panel.btnOK))
                  Panel.btnOK.PerformClick()
                  Assert.False(Panel.Visible)
              End Sub)

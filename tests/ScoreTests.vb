@@ -6,7 +6,9 @@ Public Class ScoreTests
         OnUi(Sub()
                  StartProgram()
                  Score.Bars = 0
-                 NewScore(Sub() Click(fMain.picScore, 300, 150))
+                 Dim Outside As String() = Nothing
+                 NewScore(Sub() Click(fMain.picScore, 300, 150), Sub(d) Outside = OutsideOf(d, d.txtCopyright, d.txtID, d.OK_Button))
+                 Assert.Empty(Outside)
                  Assert.Equal(4, Score.Bars)
                  Assert.Equal(Score.AreaCount, colChordLabel.Count)
                  Assert.Equal(Score.AreaCount, collblPos.Count)

@@ -121,6 +121,11 @@ Public Module TestProgram
                                      End Sub)
     End Function
 
+    ' Names of the Parts that lie, wholly or in part, outside Window's client area.
+    Public Function OutsideOf(ByVal Window As Form, ByVal ParamArray Parts() As Control) As String()
+        Return Parts.Where(Function(c) Not Window.ClientRectangle.Contains(Window.RectangleToClient(c.RectangleToScreen(c.ClientRectangle)))).Select(Function(c) c.Name).ToArray()
+    End Function
+
     ' Raises a control's mouse or key event as a user's input does.
     Public Sub Raise(ByVal Target As Control, ByVal EventName As String, ByVal Args As EventArgs)
         Target.GetType().GetMethod("On" & EventName, BindingFlags.Instance Or BindingFlags.NonPublic) _
