@@ -1074,6 +1074,16 @@ Public Class Correct
         colArea3 = colArea1
     End Function
     Private Function Correct1Area(ByVal colArea As Microsoft.VisualBasic.Collection) As Short
+        ' The single-area rules for colArea, as the two-argument form applies them. The previous
+        ' chord is that of colArea3, the area before colArea in Correct_All; at the first pair
+        ' there is none, and a row of zeros gives chord index 0.
+        If colArea3.Count > 0 Then Return Correct1Area(colArea3, colArea)
+        Dim colNone As New Microsoft.VisualBasic.Collection
+        Dim I As Integer
+        For I = 1 To 10
+            colNone.Add(0)
+        Next I
+        Return Correct1Area(colNone, colArea)
     End Function
     ''' <summary>
     ''' Single-area rules for the later area of the pair (colArea2); colArea1 supplies only the

@@ -3,14 +3,15 @@
 ''' </summary>
 Public Class MessageTests
     ' J16: a new score (dlgNew: I and V, 2/2) with I -> V written in its first two areas, bass and
-    ' tenor a fifth apart both times. The toolbar Correct button lists the parallel fifths.
+    ' tenor a fifth apart both times, tenor and alto 17 semitones apart in the first. The toolbar
+    ' Correct button lists the parallel fifths and the spacing fault, and the status line counts them.
     <Fact>
     Public Sub CorrectAllListsParallelFifths()
         OnUi(Sub()
                  StartProgram()
                  Score.Bars = 0
                  NewScore()
-                 Dim Pitch(,) As Short = {{48, 55, 60, 64}, {43, 50, 55, 59}}
+                 Dim Pitch(,) As Short = {{48, 55, 72, 76}, {43, 50, 55, 59}}
                  For a As Integer = 1 To 2
                      For v As Short = 1 To 4
                          MaxNotesIndex += 1
@@ -23,6 +24,11 @@ Public Class MessageTests
                  Next
                  Forms.frmBase.ToolStripbtnCorrect.PerformClick()
                  Assert.Contains("Bar 1, Beat 1: Bass - Tenor: Parallel fifths", fMessage.lstMessage.Items.Cast(Of String))
+                 ' Issue 12: the first area's own spacing fault is listed too, and counted.
+                 Assert.Contains("Bar 1, Beat 1: Tenor - Alto: Tenor and alto are too far apart", fMessage.lstMessage.Items.Cast(Of String))
+                 With fMessage
+                     Assert.Equal(.StringWord(309) & .StringWord(310) & .lstMessage.Items.Count & .StringWord(312), Forms.frmBase.lblMessage.Text)
+                 End With
              End Sub)
     End Sub
 
