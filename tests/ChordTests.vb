@@ -59,6 +59,31 @@ Public Class ChordTests
              End Sub)
     End Sub
 
+    ' J13, J14: the pointer over a chord label (moved for real, so that the window system raises
+    ' the label's events) widens it and shows its chord in frmChord once; leaving restores it.
+    <Fact>
+    Public Sub HoverShowsTheChordOnce()
+        OnUi(Sub()
+                 NewExercise("1", "4")
+                 Dim Label As ChordLabel = colChordLabel(1)
+                 Dim Box As ChordBox = colChordBox(1)
+                 Click(Label, 2, 2)
+                 Box.SelectedItem = fMessage.ChordName(4)
+                 Raise(Box, "DropDownClosed", EventArgs.Empty)
+                 Raise(Box, "MouseLeave", EventArgs.Empty)
+                 fChord.ToolStriplblName.Text = ""
+                 Dim Enters As Integer
+                 AddHandler Label.MouseEnter, Sub() Enters += 1
+                 Cursor.Position = Label.PointToScreen(New Point(Label.Width \ 2, Label.Height \ 2))
+                 Pump(500)
+                 Assert.Equal({1, 60}, {Enters, Label.Width})
+                 Assert.Equal(fMessage.ChordName(4), fChord.ToolStriplblName.Text)
+                 Cursor.Position = Label.PointToScreen(New Point(Label.Width \ 2, -30))
+                 Pump(500)
+                 Assert.Equal({1, CInt(Label.DefaultWidth)}, {Enters, Label.Width})
+             End Sub)
+    End Sub
+
     ' J16: Correct All recognises V and IV from the loaded chords and reports V to IV (fault 104).
     <Fact>
     Public Sub CorrectAllReportsVToIV()

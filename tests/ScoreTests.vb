@@ -62,6 +62,22 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
+    ' J9 from the note panel: right-clicking a note opens frmPanel, whose Delete deletes the note
+    ' and closes the panel, and the program goes on.
+    <Fact>
+    Public Sub NotePanelDeletesTheNote()
+        OnUi(Sub()
+                 StartProgram()
+                 NewScore()
+                 Dim n As Integer = SopranoKey(Keys.D5)
+                 ClickNote(cNote.LocationX(n), cNote.LocationY(n), MouseButtons.Right)
+                 Dim Panel As frmPanel = Application.OpenForms.OfType(Of frmPanel).Single()
+                 Click(Panel.Controls.OfType(Of Label).Single(Function(l) CStr(l.Tag) = "Delete"), 2, 2)
+                 Assert.False(cNote.Enabled(n))
+                 Assert.True(Panel.IsDisposed)
+             End Sub)
+    End Sub
+
     ' J11: a clicked note is tied to the next note of its voice and pitch, and untied again.
     <Fact>
     Public Sub TieAndUntie()
@@ -202,6 +218,26 @@ Public Class ScoreTests
                  Assert.Equal(1, cNote(1))
                  Assert.Equal(45S, cNote.Position(1))
                  Assert.Equal(71S, cNote.PitchNumber(1))
+             End Sub)
+    End Sub
+
+    ' J6, J7, J18: a press of Up, Right or Space reaches frmMain through the key pre-processing
+    ' once: the selected note goes one staff step up, the insert point one area on, and the music
+    ' starts.
+    <Fact>
+    Public Sub KeyPressActsOnce()
+        OnUi(Sub()
+                 StartProgram()
+                 NewScore()
+                 Dim n As Integer = SopranoKey(Keys.D5)
+                 Dim Position As Short = cNote.Position(n), Area As Integer = CurInsertArea
+                 Press(fMain, Keys.Up)
+                 Press(fMain, Keys.Right)
+                 Press(fMain, Keys.Space)
+                 Dim Playing As Boolean = fControl.TimerPlay.Enabled
+                 Forms.frmBase.ToolStripBtnStop.PerformClick()
+                 Assert.Equal({Position + 1, Area + 1}, {CInt(cNote.Position(n)), CurInsertArea})
+                 Assert.True(Playing)
              End Sub)
     End Sub
 

@@ -143,6 +143,22 @@ Public Module TestProgram
         Raise(Target, "KeyDown", New KeyEventArgs(KeyData))
     End Sub
 
+    ' A key press as Windows Forms delivers it: through Target's own key pre-processing, then to
+    ' its KeyDown unless the pre-processing took it.
+    Public Sub Press(ByVal Target As Control, ByVal KeyData As Keys)
+        Dim KeyDown As Message = Message.Create(Target.Handle, &H100, New IntPtr(KeyData), IntPtr.Zero)
+        If Target.PreProcessControlMessage(KeyDown) <> PreProcessControlState.MessageProcessed Then Key(Target, KeyData)
+    End Sub
+
+    ' Lets the program handle its window messages for Milliseconds.
+    Public Sub Pump(ByVal Milliseconds As Integer)
+        Dim Until As Date = Now.AddMilliseconds(Milliseconds)
+        Do While Now < Until
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+    End Sub
+
     ' Lets Answer handle the next modal dialog of type T that Action opens, then returns.
     Public Function WithDialog(Of T As Form)(ByVal Action As Action, ByVal Answer As Action(Of T)) As T
         Dim Seen As T = Nothing

@@ -13,3 +13,18 @@ Partial Class frmPrintPreview
         MyBase.OnLoad(e)
     End Sub
 End Class
+
+' Stand-in for one member of Mono's System.Drawing: the finalizer of the preview's page Graphics.
+' The preview draws each page through a Graphics of the page's bitmap and leaves both to the
+' garbage collector, as Windows allows. Mono builds the pages anew at every opening (its modal
+' form loads again), and when the collector finalizes a bitmap before its Graphics, disposing
+' that Graphics crashes the program (SIGSEGV in libgdiplus's GdipDeleteGraphics).
+' Here the page Graphics are disposed when the preview closes; the pages stay for printing.
+Partial Class frmPrintPreview
+    Protected Overrides Sub OnFormClosed(ByVal e As FormClosedEventArgs)
+        For Each G As Graphics In PrintGrafic
+            If G IsNot Nothing Then G.Dispose()
+        Next
+        MyBase.OnFormClosed(e)
+    End Sub
+End Class
