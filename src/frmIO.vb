@@ -1337,11 +1337,13 @@ Public Class frmIO
                         .Show()
                     End With
                     colPanel.Add(curpanel)
+                    ' The labels hold one line of the panel's font.
+                    Dim LineHeight As Integer = TextRenderer.MeasureText("0", curpanel.Font).Height
                     Dim curLabel1 As New Label
                     With curLabel1
                         .Parent = curpanel
                         .AutoSize = False
-                        .Size = New Size(curpanel.Width - 6, 13)
+                        .Size = New Size(curpanel.Width - 6, LineHeight)
                         .Location = New Point(2, 2)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
@@ -1358,7 +1360,7 @@ Public Class frmIO
                     With curLabel2
                         .Parent = curpanel
                         .AutoSize = False
-                        .Size = New Size(58, curpanel.Height / 4)
+                        .Size = New Size(58, LineHeight)
                         .Location = New Point(2, 15)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
@@ -1376,7 +1378,7 @@ Public Class frmIO
                     With curLabel3
                         .Parent = curpanel
                         .AutoSize = False
-                        .Size = New Size(30, curpanel.Height / 4)
+                        .Size = New Size(30, LineHeight)
                         .Location = New Point(60, 15)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
@@ -1393,7 +1395,7 @@ Public Class frmIO
                     With curLabel4
                         .Parent = curpanel
                         .AutoSize = False
-                        .Size = New Size(20, curpanel.Height / 4)
+                        .Size = New Size(20, LineHeight)
                         .Location = New Point(90, 15)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
@@ -1410,7 +1412,7 @@ Public Class frmIO
                     With curLabel5
                         .Parent = curpanel
                         .AutoSize = False
-                        .Size = New Size(10, curpanel.Height / 4)
+                        .Size = New Size(10, LineHeight)
                         .Location = New Point(110, 15)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)
@@ -1455,7 +1457,7 @@ Public Class frmIO
                     With curLabel11
                         .Parent = curpanel
                         .AutoSize = False
-                        .Size = New Size(curLabel1.Width - 118, curpanel.Height / 4)
+                        .Size = New Size(curLabel1.Width - 118, LineHeight)
                         .Location = New Point(120, 15)
                         .BackColor = Color.Lavender
                         .Margin = New Padding(0)

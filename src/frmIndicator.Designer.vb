@@ -173,7 +173,7 @@ Partial Class frmIndicator
         Me.lblExercises.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.lblExercises.Location = New System.Drawing.Point(63, 32)
         Me.lblExercises.Name = "lblExercises"
-        Me.lblExercises.Size = New System.Drawing.Size(98, 13)
+        Me.lblExercises.Size = New System.Drawing.Size(98, 14)
         Me.lblExercises.TabIndex = 96
         '
         'lblBars
@@ -182,7 +182,7 @@ Partial Class frmIndicator
         Me.lblBars.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.lblBars.Location = New System.Drawing.Point(63, 19)
         Me.lblBars.Name = "lblBars"
-        Me.lblBars.Size = New System.Drawing.Size(98, 13)
+        Me.lblBars.Size = New System.Drawing.Size(98, 14)
         Me.lblBars.TabIndex = 95
         '
         'Label3
@@ -218,7 +218,7 @@ Partial Class frmIndicator
         Me.lblTitle.BorderStyle = System.Windows.Forms.BorderStyle.FixedSingle
         Me.lblTitle.Location = New System.Drawing.Point(63, 6)
         Me.lblTitle.Name = "lblTitle"
-        Me.lblTitle.Size = New System.Drawing.Size(98, 13)
+        Me.lblTitle.Size = New System.Drawing.Size(98, 14)
         Me.lblTitle.TabIndex = 90
         '
         'btnOpen

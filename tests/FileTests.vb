@@ -25,6 +25,7 @@ Public Class FileTests
                  ' J24: the saved exercise gets its panel in the chosen work folder.
                  fIO.SetWorkFolder(IO.Path.GetDirectoryName(Path))
                  Assert.Equal({Path}, fIO.pnlBase.Controls.Cast(Of Control).Select(Function(c) CStr(c.Tag)).ToArray())
+                 Assert.True(HoldLine(fIO.pnlBase.Controls(0).Controls.OfType(Of Label)))
                  Dim Messages = WithMessageBox(Sub() fIO.OpenFiles(Path))
                  Assert.Equal({fMessage.StringWord(326)}, Messages.ToArray())
                  Assert.Equal({1, 67}, {cNote(1), CInt(cNote.PitchNumber(1))})

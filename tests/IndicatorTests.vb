@@ -7,8 +7,10 @@ Public Class IndicatorTests
                  StartProgram()
                  NewScore()
                  Dim Closed As Integer = fIndicator.Height
+                 Assert.True(fIndicator.ClientRectangle.IntersectsWith(fIndicator.btnOpen.Bounds))
                  fIndicator.btnOpen.PerformClick()
                  Assert.True(fIndicator.pnlInfo.Visible And fIndicator.Height = 200)
+                 Assert.True(HoldLine({fIndicator.lblTitle, fIndicator.lblBars, fIndicator.lblExercises}))
                  fIndicator.btnOpen.PerformClick()
                  Assert.Equal(Closed, fIndicator.Height)
                  Forms.frmBase.SopranoToolStripButton.PerformClick()

@@ -98,6 +98,34 @@ Public Class LicenceTests
              End Sub)
     End Sub
 
+    ' J30: Add License, then Remove License, from the Help menu: removing a key that is not
+    ' registered here gives its message, also when the earlier dialog is disposed (or collected)
+    ' meanwhile: Mono then shut its browser engine down, and the message failed.
+    <Fact>
+    Public Sub J30_RemoveAfterAddGivesItsMessage()
+        OnUi(Sub()
+                 StartProgram()
+                 Dim EnterKey As Action(Of frmRegist) = Sub(f)
+                                                           f.txtID1.Text = "12D4" : f.txtID2.Text = "5D78" : f.txtID3.Text = "90AB" : f.txtID4.Text = "CDEF"
+                                                       End Sub
+                 Dim Added As frmRegist = WithDialog(Of frmRegist)(Sub() Forms.frmBase.AddLicenseToolStripMenuItem.PerformClick(),
+                                                                   Sub(f)
+                                                                       EnterKey(f)
+                                                                       f.btnEntry.PerformClick()
+                                                                       WithMessageBox(Sub() f.btnFinish.PerformClick(), "Yes")
+                                                                   End Sub)
+                 Dim Messages As List(Of String) = Nothing
+                 WithDialog(Of frmRegist)(Sub() Forms.frmBase.RemoveLicenseToolStripMenuItem.PerformClick(),
+                                          Sub(f)
+                                              Added.Dispose()
+                                              EnterKey(f)
+                                              Messages = WithMessageBox(Sub() f.btnEntry.PerformClick())
+                                              f.btnCancel.PerformClick()
+                                          End Sub)
+                 Assert.Equal({fMessage.StringWord(445)}, Messages.ToArray())
+             End Sub)
+    End Sub
+
     ' J30: "Delete", an empty entry, the plain old marker and an entry of another volume count
     ' as not registered.
     <Theory>

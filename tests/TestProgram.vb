@@ -126,6 +126,12 @@ Public Module TestProgram
         Return Parts.Where(Function(c) Not Window.ClientRectangle.Contains(Window.RectangleToClient(c.RectangleToScreen(c.ClientRectangle)))).Select(Function(c) c.Name).ToArray()
     End Function
 
+    ' Whether each label is high enough for a line of its text: Mono draws a label's text only
+    ' where a whole line fits.
+    Public Function HoldLine(ByVal Labels As IEnumerable(Of Label)) As Boolean
+        Return Labels.All(Function(l) l.ClientSize.Height >= TextRenderer.MeasureText(l.Text & "0", l.Font).Height)
+    End Function
+
     ' Raises a control's mouse or key event as a user's input does.
     Public Sub Raise(ByVal Target As Control, ByVal EventName As String, ByVal Args As EventArgs)
         Target.GetType().GetMethod("On" & EventName, BindingFlags.Instance Or BindingFlags.NonPublic) _

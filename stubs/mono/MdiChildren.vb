@@ -3,11 +3,15 @@
 ' frmBase. Windows allows that; Mono refuses to add a form that has an MDI parent to any control
 ' but that parent. Here setting MdiParent takes the window off the top level, as Windows does,
 ' and the following Parent assignment places it in its panel.
+' These windows have neither control box nor text, so Windows gives them no caption; Mono draws
+' its own caption and frame on a form inside another control whatever its style, and only leaves
+' them off a form without border style. So the setter sets that style as well.
 
 Partial Class frmMain
     Public Shadows WriteOnly Property MdiParent() As Form
         Set(ByVal value As Form)
             TopLevel = False
+            FormBorderStyle = FormBorderStyle.None
         End Set
     End Property
 End Class
@@ -16,6 +20,7 @@ Partial Class frmMessage
     Public Shadows WriteOnly Property MdiParent() As Form
         Set(ByVal value As Form)
             TopLevel = False
+            FormBorderStyle = FormBorderStyle.None
         End Set
     End Property
 End Class
@@ -24,6 +29,7 @@ Partial Class frmIndicator
     Public Shadows WriteOnly Property MdiParent() As Form
         Set(ByVal value As Form)
             TopLevel = False
+            FormBorderStyle = FormBorderStyle.None
         End Set
     End Property
 End Class
@@ -32,6 +38,7 @@ Partial Class frmControl
     Public Shadows WriteOnly Property MdiParent() As Form
         Set(ByVal value As Form)
             TopLevel = False
+            FormBorderStyle = FormBorderStyle.None
         End Set
     End Property
 End Class
@@ -40,6 +47,7 @@ Partial Class frmIO
     Public Shadows WriteOnly Property MdiParent() As Form
         Set(ByVal value As Form)
             TopLevel = False
+            FormBorderStyle = FormBorderStyle.None
         End Set
     End Property
 End Class
@@ -48,6 +56,7 @@ Partial Class frmChord
     Public Shadows WriteOnly Property MdiParent() As Form
         Set(ByVal value As Form)
             TopLevel = False
+            FormBorderStyle = FormBorderStyle.None
         End Set
     End Property
 End Class
