@@ -38,6 +38,36 @@ Public Class FileTests
              End Sub)
     End Sub
 
+    ' J22, J23: the stand-in server's sample opens licensed, as a sample. With the upper voices of
+    ' its first area written, Add answer writes Answer\Sample01_01.hmn, graded as in progress, and
+    ' the work folder's panel lists it; Replace overwrites that answer; Delete File removes it.
+    <Fact>
+    Public Sub AnswerToTheSampleIsAddedReplacedAndDeleted()
+        OnUi(Sub()
+                 StartProgram()
+                 Dim Folder As String = IO.Path.GetDirectoryName(OpenSample())
+                 Dim Answer As String = IO.Path.Combine(Folder, "Answer", "Sample01_01.hmn")
+                 Assert.True(IsLicense)
+                 fIO.SetWorkFolder(Folder)
+                 For Each VoiceKey In {({2, Keys.D1}), ({3, Keys.D3}), ({4, Keys.D8})}
+                     Forms.frmBase.Voice_Select(CShort(VoiceKey(0)))
+                     Key(fMain, CType(VoiceKey(1), Keys))
+                 Next
+                 Forms.frmBase.AddAToolStripMenuItem.PerformClick()
+                 Assert.True(IO.File.Exists(Answer))
+                 Assert.Equal({fMessage.StringWord(470), "1"}, {Forms.frmBase.lblMessage.Text, CStr(Score.Answer)})
+                 Assert.Equal(2, fIO.pnlBase.Controls(0).Controls.OfType(Of ComboBox).Single().Items.Count)
+                 Dim Added As Byte() = IO.File.ReadAllBytes(Answer)
+                 Forms.frmBase.Voice_Select(4)
+                 Key(fMain, Keys.D8)
+                 Forms.frmBase.ReplaceRToolStripMenuItem.PerformClick()
+                 Assert.NotEqual(Added, IO.File.ReadAllBytes(Answer))
+                 Assert.Single(IO.Directory.GetFiles(IO.Path.GetDirectoryName(Answer)))
+                 WithMessageBox(Sub() Forms.frmBase.DeleteFileToolStripMenuItem.PerformClick(), "OK")
+                 Assert.False(IO.File.Exists(Answer))
+             End Sub)
+    End Sub
+
     ' A record of frmIO's old (.hm) format with the given fields set, written as FilePut writes it.
     Private Function OldRecord(ByVal TypeName As String, ByVal ParamArray Fields() As Object) As ValueType
         Dim Record As ValueType = Activator.CreateInstance(GetType(frmIO).GetNestedType(TypeName, Reflection.BindingFlags.NonPublic))

@@ -139,14 +139,14 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J15: with Change key on, right-clicking a chord label offers the keys; choosing G major from
-    ' area 3 on changes the key there, shows it, and spells F as F sharp.
+    ' J15: in the sample exercise, whose Modulation flag is set, right-clicking a chord label offers
+    ' the keys; choosing G major from area 3 on changes the key there, shows it, and spells F as
+    ' F sharp.
     <Fact>
     Public Sub ChangeKeyFromAnArea()
         OnUi(Sub()
                  StartProgram()
-                 NewScore(Nothing, Sub(d) d.chkChangeKey.Checked = True)
-                 Forms.frmBase.ChangekeyToolStripBtn.Checked = True
+                 OpenSample()
                  Click(colChordLabel(3), 2, 2, MouseButtons.Right)
                  Dim KeyBox As ComboBox = colKeyBox(3)
                  Assert.True(KeyBox.Visible)

@@ -107,6 +107,20 @@ Public Module TestProgram
         Return Saved
     End Function
 
+    ' Opens a copy, in a folder of its own, of the stand-in server's sample exercise through
+    ' frmIO's own open, as after a fresh start: out of the edit mode that an earlier test's new
+    ' exercise leaves (opening a file ends it only where the New button shows); returns the path.
+    Public Function OpenSample() As String
+        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "dth2-" & Guid.NewGuid().ToString("N"))
+        Dim Path As String = IO.Path.Combine(Folder, "Sample01.hmn")
+        IO.Directory.CreateDirectory(Folder)
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/server/root/dth2/Exercises/Vol1/01_Standard/01_Sample/01_Stage1/Sample01.hmn"), Path)
+        SetEdit(False)
+        Forms.frmBase.EditNewToolStripButtons(False)
+        fIO.OpenFiles(Path)
+        Return Path
+    End Function
+
     ' Makes a new score through dlgNew, opened by Action (by default the New menu item).
     Public Function NewScore(Optional ByVal Action As Action = Nothing, Optional ByVal Fill As Action(Of dlgNew) = Nothing) As dlgNew
         If Action Is Nothing Then Action = Sub() Forms.frmBase.ToolStripMenuItemNew.PerformClick()

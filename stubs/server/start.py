@@ -8,7 +8,9 @@
 # exercise version, then the web message), the list files pathtitle.txt, pathsamp.txt and
 # pathexer1-3.txt that frmDownload reads over FTP (one path per line, under Title/ or Exercises/),
 # and the files they list, fetched over HTTP: a 4-bar bass exercise made and saved with the
-# program, under the Vol.1 Standard ID, so that an unregistered copy opens it unlicensed.
+# program, under the Vol.1 Standard ID, so that an unregistered copy opens it unlicensed; the
+# sample (Exercises/Vol1/01_Standard/01_Sample/.../Sample01.hmn) is the same exercise saved as a
+# sample under that name, which the program licenses, with the Modulation flag that all carry.
 import functools
 import os
 import sys
