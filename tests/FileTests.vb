@@ -1,10 +1,4 @@
 Public Class FileTests
-    Private Function TempScore(ByVal Name As String) As String
-        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "dth2-" & Guid.NewGuid().ToString("N"))
-        IO.Directory.CreateDirectory(Folder)
-        Return IO.Path.Combine(Folder, Name)
-    End Function
-
     ' J21, J24 and J19: a score saved with Save As opens again with its note and chord label; an
     ' unknown ID makes it unlicensed, with message 326 and the Add License link.
     <Fact>

@@ -76,6 +76,11 @@ Public Class LicenceTests
              End Sub)
     End Sub
 
+    ' A well-formed key of Vol.1 Standard ("DD") in the four boxes of frmRegist.
+    Private Shared Sub EnterKey(ByVal f As frmRegist)
+        f.txtID1.Text = "12D4" : f.txtID2.Text = "5D78" : f.txtID3.Text = "90AB" : f.txtID4.Text = "CDEF"
+    End Sub
+
     ' J30: Register with a well-formed key goes to the registration page, which answers nothing
     ' here, so the page never says "complete" and nothing is stored.
     <Fact>
@@ -86,7 +91,7 @@ Public Class LicenceTests
                  DeskTopHarmony2._00.My.MySettings.Default.Vol1STDLicense = ""
                  Using f As New frmRegist With {.Tag = ""}
                      f.Show()
-                     f.txtID1.Text = "12D4" : f.txtID2.Text = "5D78" : f.txtID3.Text = "90AB" : f.txtID4.Text = "CDEF"
+                     EnterKey(f)
                      Assert.Empty(WithMessageBox(Sub() f.btnEntry.PerformClick()))
                      Assert.True(f.pnlEntry.Visible)
                      Assert.Equal("Cancel", f.btnFinish.Tag)
@@ -105,9 +110,6 @@ Public Class LicenceTests
     Public Sub J30_RemoveAfterAddGivesItsMessage()
         OnUi(Sub()
                  StartProgram()
-                 Dim EnterKey As Action(Of frmRegist) = Sub(f)
-                                                           f.txtID1.Text = "12D4" : f.txtID2.Text = "5D78" : f.txtID3.Text = "90AB" : f.txtID4.Text = "CDEF"
-                                                       End Sub
                  Dim Added As frmRegist = WithDialog(Of frmRegist)(Sub() Forms.frmBase.AddLicenseToolStripMenuItem.PerformClick(),
                                                                    Sub(f)
                                                                        EnterKey(f)

@@ -107,13 +107,18 @@ Public Module TestProgram
         Return Saved
     End Function
 
+    ' A path for a score named Name in a new folder of its own.
+    Public Function TempScore(ByVal Name As String) As String
+        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "dth2-" & Guid.NewGuid().ToString("N"))
+        IO.Directory.CreateDirectory(Folder)
+        Return IO.Path.Combine(Folder, Name)
+    End Function
+
     ' Opens a copy, in a folder of its own, of the stand-in server's sample exercise through
     ' frmIO's own open, as after a fresh start: out of the edit mode that an earlier test's new
     ' exercise leaves (opening a file ends it only where the New button shows); returns the path.
     Public Function OpenSample() As String
-        Dim Folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "dth2-" & Guid.NewGuid().ToString("N"))
-        Dim Path As String = IO.Path.Combine(Folder, "Sample01.hmn")
-        IO.Directory.CreateDirectory(Folder)
+        Dim Path As String = TempScore("Sample01.hmn")
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/server/root/dth2/Exercises/Vol1/01_Standard/01_Sample/01_Stage1/Sample01.hmn"), Path)
         SetEdit(False)
         Forms.frmBase.EditNewToolStripButtons(False)
