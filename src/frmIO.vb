@@ -657,7 +657,7 @@ Public Class frmIO
 
             If Score.Parent = "" Then
                 frmBase.lblTitle.Text = Score.Title
-                If frmBase.ToolStripbtnNew.Visible = True Then
+                If frmBase.ToolStripbtnNew.Visible = True Or frmBase.EditNewToolStripSeparator.Visible Then
                     Call frmBase.EditNewToolStripButtons(False)
                 End If
                 frmBase.ReplaceRToolStripMenuItem.Enabled = False

@@ -32,16 +32,22 @@ Public Class FileTests
              End Sub)
     End Sub
 
-    ' J22, J23: the stand-in server's sample opens licensed, as a sample. With the upper voices of
-    ' its first area written, Add answer writes Answer\Sample01_01.hmn, graded as in progress, and
-    ' the work folder's panel lists it; Replace overwrites that answer; Delete File removes it.
+    ' J22, J23: the stand-in server's sample, opened after a new exercise was made, opens licensed,
+    ' as a sample, and out of the new exercise's edit mode. With the upper voices of its first
+    ' area written, Add answer writes Answer\Sample01_01.hmn, graded as in progress, and leaves
+    ' the question as it was; the work folder's panel lists it; Replace overwrites that answer;
+    ' Delete File removes it.
     <Fact>
     Public Sub AnswerToTheSampleIsAddedReplacedAndDeleted()
         OnUi(Sub()
                  StartProgram()
-                 Dim Folder As String = IO.Path.GetDirectoryName(OpenSample())
+                 NewScore()
+                 Dim Question As String = OpenSample()
+                 Dim Asked As Byte() = IO.File.ReadAllBytes(Question)
+                 Dim Folder As String = IO.Path.GetDirectoryName(Question)
                  Dim Answer As String = IO.Path.Combine(Folder, "Answer", "Sample01_01.hmn")
                  Assert.True(IsLicense)
+                 Assert.False(Forms.frmBase.FreezeToolStripBtn.Visible)
                  fIO.SetWorkFolder(Folder)
                  For Each VoiceKey In {({2, Keys.D1}), ({3, Keys.D3}), ({4, Keys.D8})}
                      Forms.frmBase.Voice_Select(CShort(VoiceKey(0)))
@@ -49,6 +55,7 @@ Public Class FileTests
                  Next
                  Forms.frmBase.AddAToolStripMenuItem.PerformClick()
                  Assert.True(IO.File.Exists(Answer))
+                 Assert.Equal(Asked, IO.File.ReadAllBytes(Question))
                  Assert.Equal({fMessage.StringWord(470), "1"}, {Forms.frmBase.lblMessage.Text, CStr(Score.Answer)})
                  Assert.Equal(2, fIO.pnlBase.Controls(0).Controls.OfType(Of ComboBox).Single().Items.Count)
                  Dim Added As Byte() = IO.File.ReadAllBytes(Answer)

@@ -115,13 +115,11 @@ Public Module TestProgram
     End Function
 
     ' Opens a copy, in a folder of its own, of the stand-in server's sample exercise through
-    ' frmIO's own open, as after a fresh start: out of the edit mode that an earlier test's new
-    ' exercise leaves (opening a file ends it only where the New button shows); returns the path.
+    ' frmIO's own open; returns the path.
     Public Function OpenSample() As String
         Dim Path As String = TempScore("Sample01.hmn")
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../stubs/server/root/dth2/Exercises/Vol1/01_Standard/01_Sample/01_Stage1/Sample01.hmn"), Path)
         SetEdit(False)
-        Forms.frmBase.EditNewToolStripButtons(False)
         fIO.OpenFiles(Path)
         Return Path
     End Function
