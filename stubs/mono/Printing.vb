@@ -28,3 +28,19 @@ Partial Class frmPrintPreview
         MyBase.OnFormClosed(e)
     End Sub
 End Class
+
+' Stand-in for one member of Mono's Windows Forms: the OK of the Page Setup dialog. On Windows
+' the dialog writes the chosen page setup into its document's page settings and into its printer
+' settings alike, so PrinterSettings.DefaultPageSettings.Landscape, which the preview's layout
+' asks, follows the choice. Mono's dialog changes only the document's DefaultPageSettings, and
+' the printer settings stayed portrait: a landscape choice was laid out on a portrait page.
+' Here, when the dialog closes with OK, its orientation is carried to the printer settings too.
+Partial Class frmPrintPreview
+    Public Sub New()
+        InitializeComponent()
+        Dim Dialog As Form = CType(GetType(CommonDialog).GetField("form", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).GetValue(PageSetupDialog1), Form)
+        AddHandler Dialog.FormClosed, Sub()
+                                          If Dialog.DialogResult = DialogResult.OK Then PageSetupDialog1.PrinterSettings.DefaultPageSettings.Landscape = PageSetupDialog1.PageSettings.Landscape
+                                      End Sub
+    End Sub
+End Class
