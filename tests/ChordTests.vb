@@ -16,8 +16,29 @@ Public Class ChordTests
                           End Sub)
     End Sub
 
-    ' J4/J14: the checked chords are loaded and listed in the chord window's tree; clicking one
-    ' builds it there under its name and chord symbol.
+    ' Pixels of the chord window's staff, as the screen shows it, in a chord tone's colour (not
+    ' grey, nor the staff's light yellow).
+    Private Function TonePixels() As Integer
+        Dim Staff As Rectangle = Rectangle.Intersect(fChord.picChord.RectangleToScreen(fChord.picChord.ClientRectangle),
+                                                     fChord.RectangleToScreen(Rectangle.FromLTRB(0, fChord.ToolStripChord1.Bottom, fChord.ClientSize.Width, fChord.pnlChord.Top)))
+        Dim Count As Integer
+        Using Shot As New Bitmap(Staff.Width, Staff.Height)
+            Using g As Graphics = Graphics.FromImage(Shot)
+                g.CopyFromScreen(Staff.Location, Point.Empty, Staff.Size)
+            End Using
+            For x As Integer = 0 To Shot.Width - 1
+                For y As Integer = 0 To Shot.Height - 1
+                    Dim c As Color = Shot.GetPixel(x, y)
+                    If Math.Max(c.R, Math.Max(c.G, c.B)) - Math.Min(c.R, Math.Min(c.G, c.B)) > 100 Then Count += 1
+                Next
+            Next
+        End Using
+        Return Count
+    End Function
+
+    ' J4/J14: the checked chords are loaded and listed in the chord window's tree; a click on one
+    ' (a real pointer click, so that the window system handles it) builds it there under its name
+    ' and chord symbol, and its tones stay drawn on the window's staff.
     <Fact>
     Public Sub NewExerciseLoadsTheCheckedChordsIntoTheChordTree()
         OnUi(Sub()
@@ -35,8 +56,13 @@ Public Class ChordTests
                  Next
                  Assert.Equal({"1", "3", "4", "31"}, Keys.ToArray())
                  Assert.Equal({"1", "3", "4", "31"}, Leaves.ConvertAll(Function(n) CStr(n.Tag)).ToArray())
-                 Raise(fChord.tvwChord, "NodeMouseClick", New TreeNodeMouseClickEventArgs(Leaves(3), MouseButtons.Left, 1, 0, 0))
+                 Leaves(3).EnsureVisible()
+                 fChord.picChord.Refresh()
+                 Cursor.Position = fChord.tvwChord.PointToScreen(New Point(Leaves(3).Bounds.Left + 4, Leaves(3).Bounds.Top + Leaves(3).Bounds.Height \ 2))
+                 Process.Start("xdotool", "click 1").WaitForExit()
+                 Pump(500)
                  Assert.Equal({fMessage.ChordName(31), "G7"}, {fChord.ToolStriplblName.Text, fChord.ToolStriplblChordName.Text})
+                 Assert.True(TonePixels() > 0)
              End Sub)
     End Sub
 
