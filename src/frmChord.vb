@@ -270,7 +270,7 @@ Public Class frmChord
     Private Sub frmChord_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Me.Left = 0
         Me.Top = fIndicator.Height
-        Me.Width = 180
+        Me.Width = 180 * CurrentAutoScaleDimensions.Width / 6
         Me.Height = fBase.SplitContainer3.Panel1.Height - fControl.Height
         With picChord
             .Width = Me.ClientRectangle.Width + 10

@@ -586,6 +586,7 @@ Partial Class frmIndicator
         Me.lblVoice.ForeColor = System.Drawing.Color.Orange
         Me.lblVoice.Location = New System.Drawing.Point(135, 5)
         Me.lblVoice.Name = "lblVoice"
+        Me.lblVoice.MinimumSize = New System.Drawing.Size(0, 16)
         Me.lblVoice.Size = New System.Drawing.Size(33, 14)
         Me.lblVoice.TabIndex = 72
         Me.lblVoice.Text = "Bass"

@@ -7,8 +7,9 @@ Option Explicit On
 ''' </summary>
 Public Class frmIndicator
 	''' <summary>
-	''' The collapsed height. frmIndicator_Load also sets 42 directly, so change both or btnOpen
-	''' will misjudge open and closed.
+	''' The collapsed height: 42 at the designer's scale (AutoScaleDimensions 6 x 12), which
+	''' frmIndicator_Load turns to the scale of the controls for the font here, as it does the width,
+	''' in an even number of pixels so that the opening loop's 2-pixel steps end at 200.
 	''' </summary>
 	Private DefHeight As Integer = 42
     ''' <summary>
@@ -49,11 +50,12 @@ Public Class frmIndicator
     End Sub
     Private Sub frmIndicator_Load(sender As Object, e As EventArgs) _
     Handles MyBase.Load
+        DefHeight = 2 * CInt(21 * CurrentAutoScaleDimensions.Height / 12)
         With Me
             .Top = 0
             .Left = 0
-            .Height = 42
-            .Width = 180
+            .Height = DefHeight
+            .Width = 180 * CurrentAutoScaleDimensions.Width / 6
             .AutoScroll = False
         End With
         ' Setting Value raises ValueChanged, which writes the same value back to User.Language.

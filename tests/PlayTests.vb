@@ -1,7 +1,8 @@
 Public Class PlayTests
-    ' J18: the play controls open from frmControl's own button (shown in the docked window); with
-    ' the fastest tempo, the guitar and the soprano alone, play from the top sends the program
+    ' J18: the play controls open from frmControl's own button (inside the closed docked window);
+    ' with the fastest tempo, the guitar and the soprano alone, play from the top sends the program
     ' change and the entered soprano notes (velocity 100) to the MIDI device, and not the bass.
+    ' Closing the controls returns the file list below them to its place.
     <Fact>
     Public Sub PlayFromTheTopSendsTheNotes()
         Dim Log As String = IO.Path.GetTempFileName()
@@ -16,7 +17,8 @@ Public Class PlayTests
                      Key(fMain, Keys.D5)
                      Key(fMain, Keys.D6)
                      Assert.Equal(3, colNotes.Count)
-                     Assert.True(fControl.ClientRectangle.IntersectsWith(fControl.btnOpen.Bounds))
+                     Assert.Empty(OutsideOf(fControl, fControl.btnOpen))
+                     Dim Files As Rectangle = fIO.Bounds
                      fControl.btnOpen.PerformClick()
                      Assert.True(fControl.pnlTempo.Visible)
                      fControl.trbTempo.Value = fControl.trbTempo.Maximum
@@ -33,6 +35,7 @@ Public Class PlayTests
                      Assert.Equal("BPM=240", fControl.lblTempo.Text)
                      fControl.btnSolo4.PerformClick()
                      fControl.btnOpen.PerformClick()
+                     Assert.Equal(Files, fIO.Bounds)
                  End Sub)
             Dim Lines As String() = IO.File.ReadAllLines(Log)
             Assert.Contains("192 24 0", Lines)

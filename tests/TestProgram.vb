@@ -12,6 +12,9 @@ Public Module TestProgram
     Public Sub OnUi(ByVal Body As Action)
         If UiThread Is Nothing Then
             UiThread = New Threading.Thread(Sub()
+                                                ' The text rendering that the program's Main sets
+                                                ' before any window is made.
+                                                Application.SetCompatibleTextRenderingDefault(False)
                                                 For Each Item As Action In Work.GetConsumingEnumerable()
                                                     Item()
                                                 Next
@@ -139,7 +142,7 @@ Public Module TestProgram
     End Function
 
     ' Names of the Parts that lie, wholly or in part, outside Window's client area.
-    Public Function OutsideOf(ByVal Window As Form, ByVal ParamArray Parts() As Control) As String()
+    Public Function OutsideOf(ByVal Window As Control, ByVal ParamArray Parts() As Control) As String()
         Return Parts.Where(Function(c) Not Window.ClientRectangle.Contains(Window.RectangleToClient(c.RectangleToScreen(c.ClientRectangle)))).Select(Function(c) c.Name).ToArray()
     End Function
 
