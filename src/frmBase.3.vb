@@ -147,6 +147,7 @@ Partial Public Class frmBase
             ' above.
             fMain.Width = SplitContainer1.Panel1.Width - SplitContainer3.Panel1.Width
             fMessage.Width = SplitContainer2.Panel2.Width
+            fMessage.Height = SplitContainer2.Panel2.Height - 22
             fChord.Height = SplitContainer2.Panel1.Height - fChord.Top
 
 
