@@ -147,8 +147,10 @@ Partial Public Class frmBase
             ' above.
             fMain.Width = SplitContainer1.Panel1.Width - SplitContainer3.Panel1.Width
             fMessage.Width = SplitContainer2.Panel2.Width
-            fMessage.Height = SplitContainer2.Panel2.Height - 22
+            fMessage.Height = SplitContainer2.Panel2.Height - StatusStrip1.Height
             fChord.Height = SplitContainer2.Panel1.Height - fChord.Top
+            fControl.Width = SplitContainer1.Panel2.Width
+            fIO.Width = SplitContainer1.Panel2.Width
 
 
             'Set events for splitters after form has been built

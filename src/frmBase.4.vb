@@ -119,7 +119,7 @@ Partial Public Class frmBase
 
 
     Private Sub SplitContainer2_SplitterMoved(ByVal sender As Object, ByVal e As System.Windows.Forms.SplitterEventArgs)
-        fMessage.Height = SplitContainer2.Panel2.Height - 22
+        fMessage.Height = SplitContainer2.Panel2.Height - StatusStrip1.Height
         ' The score takes whatever height the message panel leaves free.
         fMain.Height = SplitContainer1.Panel1.Height - SplitContainer2.Panel2.Height
         fChord.Height = SplitContainer2.Panel1.Height - fChord.Top

@@ -371,7 +371,7 @@ Public Class frmMessage
             Case 30 : Return "Product"
             Case 31 : Return "Over Interval"
             Case 32 : Return "Sample"
-            Case 33 : Return "Modulation"
+            Case 33 : Return "Mod."
             Case 34 : Return "Edit settings"
             Case 35 : Return "Key: ON"
             Case 36 : Return "Key: OFF"

@@ -5,12 +5,13 @@ Public Class MessageTests
     ' J16: a new score (dlgNew: I and V, 2/2) with I -> V written in its first two areas, bass and
     ' tenor a fifth apart both times, tenor and alto 17 semitones apart in the first. The toolbar
     ' Correct button lists the parallel fifths and the spacing fault, and the status line counts them.
-    ' The message window fits its panel from the start, so that its list scrolls to every fault.
+    ' The message window ends above the status bar from the start, so that its list scrolls to
+    ' every fault.
     <Fact>
     Public Sub CorrectAllListsParallelFifths()
         OnUi(Sub()
                  StartProgram()
-                 Assert.True(fMessage.Bottom <= fMessage.Parent.ClientSize.Height)
+                 Assert.True(fMessage.Parent.RectangleToScreen(fMessage.Bounds).Bottom <= Forms.frmBase.StatusStrip1.RectangleToScreen(Rectangle.Empty).Top)
                  Score.Bars = 0
                  NewScore()
                  Dim Pitch(,) As Short = {{48, 55, 72, 76}, {43, 50, 55, 59}}

@@ -139,14 +139,17 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J15: in the sample exercise, whose Modulation flag is set, right-clicking a chord label offers
-    ' the keys; choosing G major from area 3 on changes the key there, shows it, and spells F as
-    ' F sharp.
+    ' J15: in the sample exercise, whose Modulation flag is set, the indicator's key-change label
+    ' shows its whole text; right-clicking a chord label offers the keys; choosing G major from
+    ' area 3 on changes the key there, shows it, and spells F as F sharp.
     <Fact>
     Public Sub ChangeKeyFromAnArea()
         OnUi(Sub()
                  StartProgram()
                  OpenSample()
+                 With fIndicator.lblCKey
+                     Assert.True(.Visible And TextRenderer.MeasureText(.Text, .Font).Width <= .ClientSize.Width)
+                 End With
                  Click(colChordLabel(3), 2, 2, MouseButtons.Right)
                  Dim KeyBox As ComboBox = colKeyBox(3)
                  Assert.True(KeyBox.Visible)
