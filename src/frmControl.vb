@@ -280,7 +280,7 @@ Public Class frmControl
     Me.Top = 0
     Me.Width = fBase.SplitContainer1.Panel2.Width - 50
     ' The closed height is 42 at the designer's scale (6 x 12); it follows the controls' scale
-    ' here, in an even number of pixels, so that the opening loop's 2-pixel steps end at 200.
+    ' here, in an even number of pixels, as the open height (200) does in btnOpen_Click.
     DefHeight = 2 * CInt(21 * CurrentAutoScaleDimensions.Height / 12)
     Me.Height = DefHeight
 
@@ -487,9 +487,9 @@ Public Class frmControl
           pnlSolo.Visible = False
 
           ' Each 2-pixel step grows this form and moves fIO down and shrinks it by 2. Both this
-          ' loop and the collapse loop run the same number of steps (80 from 42), so fIO returns
-          ' to its place.
-          For n1 As Integer = DefHeight To 200 Step 2
+          ' loop (from DefHeight to 200 at the designer's scale) and the collapse loop run the
+          ' same number of steps, so fIO returns to its place.
+          For n1 As Integer = DefHeight To 2 * CInt(100 * CurrentAutoScaleDimensions.Height / 12) Step 2
             .Height = n1
             With fIO
               .Top = .Top + 2

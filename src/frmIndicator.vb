@@ -9,7 +9,8 @@ Public Class frmIndicator
 	''' <summary>
 	''' The collapsed height: 42 at the designer's scale (AutoScaleDimensions 6 x 12), which
 	''' frmIndicator_Load turns to the scale of the controls for the font here, as it does the width,
-	''' in an even number of pixels so that the opening loop's 2-pixel steps end at 200.
+	''' in an even number of pixels, as btnOpen_Click does the open height (200), so that the
+	''' 2-pixel steps end on it.
 	''' </summary>
 	Private DefHeight As Integer = 42
     ''' <summary>
@@ -187,10 +188,10 @@ Public Class frmIndicator
                 If .Height <= DefHeight Then
                     ' pnlInfo reappears only after the full height is reached.
                     pnlInfo.Visible = False
-                    ' Each 2 px of growth moves fChord down 2 px and shrinks it 2 px. 42 to 200 is
-                    ' 80 steps, or 160 px. Closing reverses the same number of steps, so the step
-                    ' sizes must match.
-                    For H = DefHeight To 200 Step 2
+                    ' Each 2 px of growth moves fChord down 2 px and shrinks it 2 px, from DefHeight
+                    ' to the open height (200 at the designer's scale). Closing reverses the same
+                    ' number of steps, so the step sizes must match.
+                    For H = DefHeight To 2 * CInt(100 * CurrentAutoScaleDimensions.Height / 12) Step 2
                         .Height = H
                         fChord.Top = fChord.Top + 2
                         fChord.Height = fChord.Height - 2

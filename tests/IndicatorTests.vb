@@ -1,7 +1,8 @@
 Public Class IndicatorTests
     ' J31: the indicator's button, inside the closed window, opens and closes the score
-    ' information, and the chord window below returns to its place; the voice label, shown whole
-    ' with its text, ends keyboard entry when clicked; the window's panel shows both.
+    ' information, held whole in the opened window, and the chord window below returns to its
+    ' place; the voice label, shown whole with its text, ends keyboard entry when clicked; the
+    ' window's panel shows both.
     <Fact>
     Public Sub IndicatorPanelAndVoiceLabel()
         OnUi(Sub()
@@ -11,7 +12,8 @@ Public Class IndicatorTests
                  Dim Chord As Rectangle = fChord.Bounds
                  Assert.Empty(OutsideOf(fIndicator, fIndicator.btnOpen))
                  fIndicator.btnOpen.PerformClick()
-                 Assert.True(fIndicator.pnlInfo.Visible And fIndicator.Height = 200)
+                 Assert.True(fIndicator.pnlInfo.Visible)
+                 Assert.Empty(OutsideOf(fIndicator, fIndicator.pnlInfo, fIndicator.lblFilePath))
                  Assert.True(HoldLine({fIndicator.lblTitle, fIndicator.lblBars, fIndicator.lblExercises}))
                  fIndicator.btnOpen.PerformClick()
                  Assert.Equal(Closed, fIndicator.Height)

@@ -21,8 +21,8 @@ Public Class PlayTests
                      Dim Files As Rectangle = fIO.Bounds
                      fControl.btnOpen.PerformClick()
                      Assert.True(fControl.pnlTempo.Visible)
-                     ' The opened panels' right ends lie inside the window, which fills its column.
-                     Assert.True({fControl.pnlTempo, fControl.pnlInstruments, fControl.pnlSolo}.All(Function(p) p.Right <= fControl.ClientSize.Width))
+                     ' The opened panels lie wholly inside the window, which fills its column.
+                     Assert.Empty(OutsideOf(fControl, fControl.pnlTempo, fControl.pnlInstruments, fControl.pnlSolo))
                      fControl.trbTempo.Value = fControl.trbTempo.Maximum
                      Raise(fControl.trbTempo, "Scroll", EventArgs.Empty)
                      fControl.cmbInst.SelectedIndex = 3
