@@ -1218,7 +1218,7 @@ Public Class Notes2
             If Not .Visible(Index) = Value Then
 
                 Canvas = fMain.picScore '描画先のDC取得
-                Sign = CStr(colNotes.Item(mClickIndex).nNotesName)
+                Sign = CStr(colNotes.Item(Index).nNotesName)
                 If Value = True Then
                     x = .LocationX(Index)
                     y = .LocationY(Index)
@@ -1971,6 +1971,8 @@ Public Class Notes2
                 End If
                 'ChangeXでSlide分逆移動
                 .LocationX(nLayer) = .LocationX(nLayer) + vSlideX
+                NewPreX = .LocationX(nLayer)
+                NewPreY = .LocationY(nLayer)
                 'Inverse colNote.Layer
                 Dim vSlide As Short = .Voice(nLayer)
                 Note_PreSet(nLayer, .Voice(nLayer))
@@ -2444,6 +2446,7 @@ Public Class Notes2
 
         Canvas.BackgroundImage = flagScore
         Canvas.Invalidate()
+        pPen.Dispose()
 
     End Sub
 

@@ -1845,11 +1845,11 @@ Public Class Correct
         If Tonality1 = Tonality2 Then
             If ChordIndex1 > 0 And ChordIndex2 > 0 Then
                 If ChordIndex1 = 2 - Score.IsMinor(Area1) * 1000 And ChordIndex2 = 4 - Score.IsMinor(Area2) * 1000 Then
-                    ' C is filled by loop position, not packed: voice 4 goes in slot 0, voice 3 in
-                    ' slot 1 and voice 2 in slot 2.
+                    ' C is packed: the voices found, from voice 4 down to voice 2, fill slots 0,
+                    ' 1 and 2 in turn.
                     For I = 4 To 2 Step -1
                         If cN(I) - nN(I) <= 0 Then
-                            C(Interval) = I
+                            C(Count) = I
                             Count = Count + 1
                         End If
                         Interval = Interval + 1

@@ -143,7 +143,7 @@ Public Class DlgOption
         DisplayChanged = False
     End Sub
 
-    Private Sub cmbDisplay_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmbDisplay_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbDisplay.SelectedIndexChanged
         DisplayChanged = True
     End Sub
 
@@ -160,17 +160,17 @@ Public Class DlgOption
         nudTnrLow.Value = 48
     End Sub
 
-    Private Sub nudSopLow_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub nudSopLow_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles nudAltHigh.ValueChanged, nudAltLow.ValueChanged, nudTnrHigh.ValueChanged, nudTnrLow.ValueChanged, nudSopHigh.ValueChanged, nudSopLow.ValueChanged, nudBasHigh.ValueChanged, nudBasLow.ValueChanged
         nudChanged = True
     End Sub
 
-    Private Sub chkHowTo_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkHowTo_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkHowTo.CheckedChanged
         If chkHowTo.Checked Then
             chkStartform.Checked = True
         End If
     End Sub
 
-    Private Sub chkStartform_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub chkStartform_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkStartform.CheckedChanged
         If Not chkStartform.Checked Then
             chkHowTo.Checked = False
         End If

@@ -684,6 +684,7 @@ Public Module Module3
         CurNoteIndex = 0
         mClickIndex = 0
         CurInsertArea = 0
+        fMain.CurPosIndex = 0
         StartPlayArea = 1
         For Each Col As Collection In New Collection() {collblPos, colChordLabel, colChordBox, colKeyBox, colKeyLabel}
             For Each Ctrl In Col

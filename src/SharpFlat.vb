@@ -419,6 +419,7 @@ Public Class SharpFlat
         Else
             Graphics.DrawString(StringName, fNote, Color, newRect, StringFormat)
         End If
+        Graphics.Dispose()
     End Sub
 
     ''' <summary>
@@ -468,6 +469,8 @@ Public Class SharpFlat
             ' Notes whose pitch came from this sign must either be relinked or be reset.
             If newNote.Enabled(cCount1) And newNote.LinkOther(cCount1) = Index Then       'changing sharp/flat note
                 newdeleteNote = colNotes(1)
+                cCount2 = 0
+                cMaxPosition = 0
                 For Each newNote2 In colNotes
                     cCount2 = cCount2 + 1
                     If cCount2 <= colNotes.Count Then

@@ -230,7 +230,7 @@ Public Class Ties
             colTies.Add(tie, objID, , )
             AreaS(objID) = GetAreaNumber(Index1)  'Individual Note Array Index
             AreaE(objID) = GetAreaNumber(Index2)
-            BeginStep(objID) = GetSteps(.tY1)
+            BeginStep(objID) = GetSteps(cNote.LocationY(Index1))
             Enabled(objID) = True
             NoteIndex1(objID) = Index1
             NoteIndex2(objID) = Index2
@@ -276,7 +276,7 @@ Public Class Ties
         Y2 = cNote.LocationY(Index2)
 
         tiePen = New Pen(Color.Black, 1)
-        Dim UL As Short = CShort(cNote.Voice(Index1) Mod 2 * 2 - 1)                 'Upward/Downward
+        Dim UL As Short = CShort((cNote.Voice(Index1) Mod 2) * 2 - 1)                 'Upward/Downward
 
         tieHeight = 30.0F
         w = X2 - X1
@@ -341,6 +341,7 @@ Public Class Ties
         ' visible.
         Canvas.BackgroundImage = flagScore
         Canvas.Invalidate()
+        tiePen.Dispose()
     End Sub
     Public Sub Draw_Tie(ByVal Index As Integer, ByVal Canvas As PictureBox)
         Dim degrees0, degrees1, degrees2, arcHeight As Single
@@ -367,7 +368,7 @@ Public Class Ties
         If MultiSteps(Index) Then
             ' The fill comes after the first arc so that it trims that arc's overhang past the row
             ' end before the second arc is drawn.
-            Dim rr As New Rectangle(StepWidth + 20 + 1, Y1, Canvas.Width - (StepWidth + 20), arcHeight * 2)
+            Dim rr As New Rectangle(StepWidth + 20 + 1, Y1 - arcHeight / 2, Canvas.Width - (StepWidth + 20), arcHeight * 2)
             paint.FillRectangle(Brushes.White, rr)
             flagGraphics.FillRectangle(Brushes.White, rr)
 
@@ -379,9 +380,10 @@ Public Class Ties
             flagGraphics.DrawArc(tiePen, X1, Y1, w, arcHeight, degrees2 * UL, degrees1 * UL)
         End If
 
-        ' The Graphics from CreateGraphics is disposed here, because each call hands out a new
-        ' one.
+        ' The Graphics from CreateGraphics and the pen are disposed here, because each call makes
+        ' new ones.
         paint.Dispose()
+        tiePen.Dispose()
     End Sub
 
 End Class

@@ -122,8 +122,10 @@ Public Class dlgNew
                 Case "DeskTopHarmonyCE"
                     Score.ID = "User_" & txtID.Text
             End Select
-            ' "User_" alone means txtID was empty in the branch that adds the prefix.
+            ' "User_" alone means txtID was empty in the branch that adds the prefix. The old bar
+            ' count is put back, so OK again after the ID is given still sees the change.
             If Score.ID = "" Or Score.ID = "User_" Then
+                Score.Bars = intBarsOld
                 MessageBox.Show(fMessage.StringWord(460), fMessage.StringWord(301), MessageBoxButtons.OK)
                 Me.Cursor = Windows.Forms.Cursors.Default
                 Exit Sub
@@ -1056,7 +1058,7 @@ Public Class dlgNew
             Else
                 txtTitle.Text = User.FileNameBefore & CStr(User.FileNumberDefault)
             End If
-            If User.Copyright = "" Then
+            If User.Copyright <> "" Then
                 txtCopyright.Text = User.Copyright
             End If
 
@@ -1404,15 +1406,15 @@ Public Class dlgNew
                 bolNodeCheckAuto = True
                 For i1 As Integer = 0 To .Nodes.Count - 1
                     shtCollectionCount += 1
-                    If shtCollectionCount > colTreeViewCheck(Major).Count Then Exit Sub
+                    If shtCollectionCount > colTreeViewCheck(Major).Count Then bolNodeCheckAuto = False : Exit Sub
                     .Nodes.Item(i1).Checked = colTreeViewCheck(Major).Item(shtCollectionCount)
                     For i2 As Integer = 0 To .Nodes.Item(i1).Nodes.Count - 1
                         shtCollectionCount += 1
-                        If shtCollectionCount > colTreeViewCheck(Major).Count Then Exit Sub
+                        If shtCollectionCount > colTreeViewCheck(Major).Count Then bolNodeCheckAuto = False : Exit Sub
                         .Nodes.Item(i1).Nodes.Item(i2).Checked = colTreeViewCheck(Major).Item(shtCollectionCount)
                         For i3 As Integer = 0 To .Nodes.Item(i1).Nodes.Item(i2).Nodes.Count - 1
                             shtCollectionCount += 1
-                            If shtCollectionCount > colTreeViewCheck(Major).Count Then Exit Sub
+                            If shtCollectionCount > colTreeViewCheck(Major).Count Then bolNodeCheckAuto = False : Exit Sub
                             .Nodes.Item(i1).Nodes.Item(i2).Nodes.Item(i3).Checked = colTreeViewCheck(Major).Item(shtCollectionCount)
                             If .Nodes.Item(i1).Nodes.Item(i2).Nodes.Item(i3).Checked Then shtCheckCount2 += 1
                         Next

@@ -59,6 +59,7 @@ Partial Public Class frmBase
                     User.AppVersion(3) = CShort(.Revision)
                 End With
             Catch ex As Exception
+                FileClose(fnum)
                 MessageBox.Show(ex.Message, fMessage.StringWord(301), MessageBoxButtons.OK)
                 ' Rethrowing stops the rest of Load.
                 Throw
@@ -385,20 +386,21 @@ Partial Public Class frmBase
                     Me.Refresh()
                     Try
                         ' Lang makes the name versione.txt, versionj.txt or version.txt.
-                        ' DownloadFile does not overwrite an existing file, so the copy is deleted
-                        ' after reading.
-                        My.Computer.Network.DownloadFile(htpFol + "/version" + Lang + ".txt", Application.UserAppDataPath & "\version.txt")
+                        ' The copy is deleted after reading. A copy left by a failed read is
+                        ' overwritten by the next check's download.
+                        My.Computer.Network.DownloadFile(htpFol + "/version" + Lang + ".txt", Application.UserAppDataPath & "\version.txt", "", "", _
+                            False, 100000, True)
                         Dim myFilePath As String = Application.UserAppDataPath & "\version.txt"
                         ' The version file must hold five integer lines and then the message line.
                         ' A non-numeric line makes CInt throw, and the handler below shows that in
                         ' lblMessage.
-                        Dim OFile As New System.IO.StreamReader(myFilePath, System.Text.Encoding.Default)
                         Dim i As Integer
-                        For i = 0 To 4
-                            TempVer(i) = CInt(OFile.ReadLine)
-                        Next i
-                        WebMessage = OFile.ReadLine
-                        OFile.Close()
+                        Using OFile As New System.IO.StreamReader(myFilePath, System.Text.Encoding.Default)
+                            For i = 0 To 4
+                                TempVer(i) = CInt(OFile.ReadLine)
+                            Next i
+                            WebMessage = OFile.ReadLine
+                        End Using
                         ' A message already shown once is kept in My.Settings.WebMessage and is
                         ' not shown again.
                         If WebMessage = My.Settings.WebMessage Then
@@ -587,20 +589,23 @@ Partial Public Class frmBase
 
                     End Try
                 Else
-                    ' Both flags are reset before the worker starts, so results from an earlier
-                    ' run are not read.
+                    ' The flags and the error are reset before the worker starts, so results
+                    ' from an earlier run are not read. RunWork is True until DoWork ends, so a
+                    ' worker that starts late is not taken as ended.
                     WorkerFinish = False
-                    RunWork = False
+                    RunWork = True
+                    WorkError = ""
                     BackgroundWorker1.RunWorkerAsync()
                     Dim P As Short = 0
                     Dim Msg As String = SplashMessage
                     Do
                         System.Threading.Thread.Sleep(2000)
                         If WorkerFinish Then Exit Do
-                        ' RunWork is True only while DoWork is inside its copy, so False here
-                        ' means the worker is not running.
+                        ' RunWork turns False when DoWork ends, so False here means the worker
+                        ' is not running. Its copy error, if any, is the return value.
                         If Not RunWork Then
                             BackgroundWorker1.CancelAsync()
+                            MM = WorkError
                             Exit Do
                         End If
 
@@ -613,6 +618,7 @@ Partial Public Class frmBase
                         If P > 5 Then
                             Msg = SplashMessage
                             P = 0
+                            ReSet += 1
                         End If
                         If ReSet > 5 Then
                             ' Same pattern as the splash message: 446 when the Exercises folder
@@ -636,13 +642,14 @@ Partial Public Class frmBase
     '-- BackgroundWorker1 is Data copy part
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
 
-        ' RunWork brackets the copy. A copy error ends the work without a message, and RunWork
-        ' still becomes False.
+        ' RunWork brackets the copy. A copy error ends the work with its message in WorkError, and
+        ' RunWork still becomes False.
         RunWork = True
         '------
         Try
             My.Computer.FileSystem.CopyDirectory(SourceFol, DestinationFol, True)
         Catch ex As Exception
+            WorkError = ex.Message
             Exit Try
         End Try
         RunWork = False

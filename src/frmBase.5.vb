@@ -3,7 +3,8 @@ Partial Public Class frmBase
 
     ''' <summary>
     ''' Visible set to True enters edit mode and False returns to normal mode. Besides showing or
-    ''' hiding buttons, it also turns the print, add and replace items on or off.
+    ''' hiding buttons, it also turns the print, add and replace items on or off. Normal mode
+    ''' leaves the replace items to the caller, which sets them by the score's Parent.
     ''' </summary>
     Public Sub EditNewToolStripButtons(ByVal Visible As Boolean)
         If Visible Then
@@ -38,6 +39,10 @@ Partial Public Class frmBase
             FreezeToolStripBtn.Visible = False
             EditToolStripBtn.Visible = False
             CompleteToolStripBtn.Visible = False
+
+            AddAToolStripMenuItem.Enabled = True
+            AddToolStripMenuItem.Enabled = True
+            Module3.fIO.AddAnswerAToolStripMenuItem.Enabled = True
 
             ToolStripButtonPrint.Enabled = True
             ToolStripMenuItemPrint.Enabled = True

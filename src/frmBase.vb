@@ -74,6 +74,10 @@ Partial Public Class frmBase
     ''' </summary>
     Private WorkerFinish As Boolean                     '完了したか?
     ''' <summary>
+    ''' The message of the background copy's error, "" when the copy succeeded.
+    ''' </summary>
+    Private WorkError As String
+    ''' <summary>
     ''' Like the other string fields, this is Nothing until assigned.
     ''' </summary>
     Private HelpFile As String                          '読み込むヘルプファイル名

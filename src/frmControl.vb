@@ -211,6 +211,8 @@ Public Class frmControl
         .BackColor = colPosColor(j)
       End With
     Next
+    ' The first step after the restart gives the preceding area back PosColor.
+    If PlayArea > 1 Then PosColor = colPosColor(PlayArea - 1)
 
     TimerPlay.Start()
   End Sub

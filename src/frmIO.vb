@@ -378,6 +378,7 @@ Public Class frmIO
                     End If
                     User.OpenFilePath = updateFile.DirectoryName
                     Call PanelReset()
+                    OpenFiles = True
                 End If
             End With
         Catch ex As Exception
@@ -591,15 +592,15 @@ Public Class frmIO
             If AppInfo.ProductName <> "DeskTopHarmony" Then
                 MsgBox(fMessage.StringWord(325)) '★ 2.0  2.1用
                 FileClose()
-                Exit Sub
+                Exit Try
             ElseIf AppInfo.ProductVersion > 2 Then
                 MsgBox(fMessage.StringWord(326))
                 FileClose()
-                Exit Sub
+                Exit Try
             ElseIf AppInfo.FileVersion > 1 Then
                 MsgBox(fMessage.StringWord(327)) '★ 2.0  2.1用
                 FileClose()
-                Exit Sub
+                Exit Try
             End If
 
             FileGet(FileNo, Score)
@@ -909,8 +910,11 @@ Public Class frmIO
 
             fChord.ToolStriplblKey.Text = ""
         Catch ex As Exception
+            FileClose()
+            frmBase.PrgBar.Visible = False
             Call MessageBox.Show(ex.Message)
         End Try
+        fMain.picScore.Visible = True
         Me.Cursor = Windows.Forms.Cursors.Default
 
 
@@ -1490,6 +1494,10 @@ Public Class frmIO
             Me.Cursor = Windows.Forms.Cursors.Default
             Me.pnlBase.Visible = True
         Catch ex As Exception
+            FileClose()
+            frmBase.PrgBar.Visible = False
+            Me.Cursor = Windows.Forms.Cursors.Default
+            Me.pnlBase.Visible = True
             Call MessageBox.Show(ex.Message, fMessage.StringWord(301), MessageBoxButtons.OK) 'For Share
         End Try
     End Sub
@@ -1692,6 +1700,7 @@ Find:
             Dim PasteIndex As Integer = 0
             For i As Integer = 1 To colNotes.Count
                 Dim cNote As clsNotes = CType(colNotes(i), clsNotes)
+                PasteIndex = 0
                 For Each pastNtoes As Object In PasteList
                     If pastNtoes = i Then
                         PasteIndex = i
@@ -1708,10 +1717,10 @@ Find:
             User.FixLength = FixedLength
             With frmBase
                 If Score.IsExercises = True Then
-                    .nudChordAssistant.Value = Score.ChordAssistant
                     .nudChordAssistant.Maximum = Score.ChordAssistant
-                    .nudCorrection.Value = Score.CorrectionLevel
+                    .nudChordAssistant.Value = Score.ChordAssistant
                     .nudCorrection.Maximum = Score.CorrectionLevel
+                    .nudCorrection.Value = Score.CorrectionLevel
                 End If
             End With
             Call cCorrect.Correct_All(True)
@@ -1927,7 +1936,7 @@ Find:
     Private h As Short
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         If colcmbAnswer.Count > 0 Then
-            h += 1
+            h = (h + 1) Mod 2
             For i As Integer = 1 To colcmbAnswer.Count
                 Dim cmbAns As ComboBox = CType(colcmbAnswer(i), ComboBox)
                 If h Mod 2 = 0 Then

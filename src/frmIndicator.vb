@@ -215,17 +215,18 @@ Public Class frmIndicator
     Handles btnMore.Click
         Dim H As Integer
         With Me
-            ' Opening always starts from 200, whatever the current height.
+            ' Each loop starts one step away from the current height, so fChord moves exactly as
+            ' far as the height changes and a later close with btnOpen brings it back.
             If .Height < 600 Then
                 fpnHide.Visible = False
-                For H = 200 To 600 Step 2
+                For H = .Height + 2 To 600 Step 2
                     .Height = H
                     fChord.Top = fChord.Top + 2
                     fChord.Height = fChord.Height - 2
                 Next
                 fpnHide.Visible = True
             Else
-                For H = .Height To 200 Step -2
+                For H = .Height - 2 To 200 Step -2
                     .Height = H
                     fChord.Top = fChord.Top - 2
                     fChord.Height = fChord.Height + 2

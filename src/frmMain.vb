@@ -564,12 +564,12 @@ Public Class frmMain
             Else
                 KeyLabel.Visible = False
             End If
-            ' The new key is copied forward from the chosen area. It stops at an area already in
-            ' that key, whose label is hidden, or at a later area with a visible key label, so
+            ' The new key is copied forward from the chosen area. It stops at a later area already
+            ' in that key, whose label is hidden, or at a later area with a visible key label, so
             ' later key changes stay intact.
             For i = KeyBox.Tag To Score.AreaCount
                 With CType(colKeyLabel(i), Label)
-                    If Score.Tonality(i) = BoxTonality(Area, 0) And Score.IsMinor(i) = BoxTonality(Area, 1) Then
+                    If i > KeyBox.Tag And Score.Tonality(i) = BoxTonality(Area, 0) And Score.IsMinor(i) = BoxTonality(Area, 1) Then
                         .Visible = False
                         Exit Sub
                     Else

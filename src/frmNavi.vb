@@ -37,8 +37,7 @@ Public Class frmNavi
         Dim ret As String = ""
 
         If Item.Length > 3 Then
-            ' Substring(0, 5) needs at least five characters.
-            If Item.Substring(0, 5) = "Stage" Then
+            If Item.StartsWith("Stage") Then
                 ret = fMessage.StringWord(33) & Item.Substring(5)
             Else
                 Select Case Item
@@ -307,8 +306,7 @@ Public Class frmNavi
         Dim tg As String = sender.Tag.ToString.Substring(3)
         ' A panel Tag is the tab number, the level, the position in its row and then the folder
         ' path. For example, "213C:\...\03_b2" is tab 2, level 1, third panel. Each of the three
-        ' leading fields is read as one character, so this layout holds only while each is a
-        ' single digit.
+        ' leading fields is read as one character, so a row's position keeps only its last digit.
         Dim pageNo As Short = CShort(sender.Tag.ToString.Substring(1, 1))
         Dim volNo As Short = CShort(sender.Tag.ToString.Substring(0, 1))
         Dim linNo As Short = CShort(sender.Tag.ToString.Substring(2, 1))
@@ -440,7 +438,7 @@ Public Class frmNavi
                     .Cursor = Cursors.Hand
                     ' The level is one deeper than the clicked panel's level. The tab number comes
                     ' from CurPages.
-                    .Tag = CurPages & pageNo + 1 & n & dirname
+                    .Tag = CurPages & pageNo + 1 & n Mod 10 & dirname
                     .BackColor = DefColor
                     AddHandler .MouseEnter, AddressOf Panel_MouseEnter
                     AddHandler .MouseLeave, AddressOf Panel_MouseLeave

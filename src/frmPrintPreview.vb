@@ -192,6 +192,7 @@ Partial Public Class frmPrintPreview
             G.DrawString(".", fNote, Color, K, StringFormat)
             PrintGrafic(PicNum).DrawString(".", fNote, Color, K, StringFormat)
         Next i
+        G.Dispose()
     End Sub
 
     Private Sub SubLine(ByVal X As Single, ByVal Y As Single, ByVal Sender As PictureBox, ByVal Index As Integer, ByVal PicNum As Short)
@@ -394,7 +395,7 @@ Partial Public Class frmPrintPreview
                     ' The key name is prefixed only where the key differs from the last one
                     ' printed, starting from the opening key.
                     If Score.Tonality(cLabel.Area) <> iKey Then
-                        chordName = fIndicator.KeyString(Score.Tonality(cLabel.Area), Score.IsMinor(0)) & ":" & chordName
+                        chordName = fIndicator.KeyString(Score.Tonality(cLabel.Area), Score.IsMinor(cLabel.Area)).Substring(User.LanguageMusical * 5, 5).TrimEnd() & ":" & chordName
                         iKey = Score.Tonality(cLabel.Area)
                     End If
                     Dim PicNumC As Short = aryAreaCanvas(cLabel.Area)
@@ -433,6 +434,7 @@ Partial Public Class frmPrintPreview
         Dim fontName As Font = New Font("mfont3", 32)
         Dim rectF As New Rectangle(X - HalfAdjustX, Y + NoteAdjustY, 0, 0)
         PrintGrafic(PicNum).DrawString(StringName, fontName, Color, rectF, StringFormat)
+        fontName.Dispose()
 
     End Sub
     ''' <summary>
@@ -520,6 +522,7 @@ Partial Public Class frmPrintPreview
 
             PrintGrafic(PicNum2).DrawArc(pen, x3, y3, PicWidth, PictureDiameter, PictureStep * VoiceFugo, Sita * VoiceFugo)
         End If
+        pen.Dispose()
     End Sub
 
     ''' <summary>
@@ -672,9 +675,9 @@ Partial Public Class frmPrintPreview
 
         ' Systems per page: a 1000-high page holds 4 systems of 217.
         BarPerSheet = CShort(PageHeight \ PaperHeight)
-        ' This is the last page index, not the page count. Four systems need 868 and give 0; five
-        ' systems need 1085 and give 1.
-        PrintPage = CShort(PaperHeight * M1 \ PageHeight)
+        ' This is the last page index, not the page count. With 4 systems a page, four systems
+        ' give 0, five give 1 and nine give 2.
+        PrintPage = CShort((M1 - 1) \ BarPerSheet)
 
         ReDim PageStep(PrintPage)
         BarPerPageP = M1
@@ -918,6 +921,7 @@ Partial Public Class frmPrintPreview
                                 PrintGrafic(k).DrawString(StringTS, fD, Brushes.Black, rectTD, StringFormat)
                                 rectTD = New Rectangle(LocationX1 + 6, LocationY1, 0, 0)
                                 StringTS = Score.TimeSignature_Upper - 10
+                                LocationX1 -= 2
                             End If
                         Else
                             StringTS = Score.TimeSignature_Lower

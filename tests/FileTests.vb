@@ -20,6 +20,12 @@ Public Class FileTests
                  fIO.SetWorkFolder(IO.Path.GetDirectoryName(Path))
                  Assert.Equal({Path}, fIO.pnlBase.Controls.Cast(Of Control).Select(Function(c) CStr(c.Tag)).ToArray())
                  Assert.True(HoldLine(fIO.pnlBase.Controls(0).Controls.OfType(Of Label)))
+                 ' A file too short to read is reported, and the panel and the cursor come back.
+                 Dim ShortFile As String = IO.Path.Combine(IO.Path.GetDirectoryName(Path), "Short.hmn")
+                 IO.File.WriteAllBytes(ShortFile, {1})
+                 Assert.Single(WithMessageBox(Sub() fIO.SetWorkFolder(IO.Path.GetDirectoryName(Path))))
+                 Assert.True(fIO.pnlBase.Visible And fIO.Cursor = Cursors.Default)
+                 IO.File.Delete(ShortFile)
                  Dim Messages = WithMessageBox(Sub() fIO.OpenFiles(Path))
                  Assert.Equal({fMessage.StringWord(326)}, Messages.ToArray())
                  Assert.Equal({1, 67}, {cNote(1), CInt(cNote.PitchNumber(1))})
@@ -78,12 +84,17 @@ Public Class FileTests
         Return Record
     End Function
 
-    ' J20: File > Open takes an old .hm file: its bars, note and chord label come in, and the
-    ' old-file panel of dlgNew finishes the import.
+    ' J20: File > Open takes an old .hm file, also after an exercise at chord-assistant level 1:
+    ' its bars, note and chord label come in, and the old-file panel of dlgNew finishes the
+    ' import.
     <Fact>
     Public Sub OldHmFileIsImported()
         OnUi(Sub()
                  StartProgram()
+                 NewScore(Nothing, Sub(d)
+                                       d.chkExercises.Checked = True
+                                       d.nudChordAssistant.Value = 1
+                                   End Sub)
                  SetEdit(False)
                  Dim Path As String = TempScore("Old.hm")
                  Dim FileNo As Integer = FreeFile()

@@ -7,9 +7,9 @@ Public Class LicenceTests
     End Structure
 
     ' Writes a score with this ID as frmIO saves it and opens it through frmIO.OpenFiles.
-    Private Shared Function OpenScore(ByVal ID As String) As List(Of String)
+    Private Shared Function OpenScore(ByVal ID As String, Optional ByVal Product As String = "DeskTopHarmony") As List(Of String)
         Dim FileName As String = IO.Path.Combine(IO.Path.GetTempPath(), "licence_test.hmn")
-        Dim Header As New AppHeader With {.ProductName = "DeskTopHarmony", .ProductVersion = 2, .FileVersion = 1}
+        Dim Header As New AppHeader With {.ProductName = Product, .ProductVersion = 2, .FileVersion = 1}
         Dim Own As New ScoreData With {.ID = ID, .Title = "own", .IsBase = {True}, .IsMinor = {False}, .Tonality = {0}}
         Dim FileNo As Integer = FreeFile()
         FileOpen(FileNo, FileName, OpenMode.Binary, OpenAccess.Write)
@@ -25,7 +25,8 @@ Public Class LicenceTests
     End Function
 
     ' J19: a score of one's own with an unknown ID opens unlicensed, with the Add License link,
-    ' and Play is refused with its message.
+    ' and Play is refused with its message. Another product's file is refused with its message,
+    ' and the score shows again.
     <Fact>
     Public Sub J19_UnknownIDOpensUnlicensedAndRefusesPlay()
         OnUi(Sub()
@@ -36,6 +37,8 @@ Public Class LicenceTests
                  Assert.Equal({fMessage.StringWord(326)}, Shown.ToArray)
                  Assert.True(fBase.lblAddLicense.Available)
                  Assert.Equal({fMessage.StringWord(338)}, WithMessageBox(Sub() fControl.Play_Music(1)).ToArray)
+                 Assert.Equal({fMessage.StringWord(325)}, OpenScore("MYOWNSCORE", "Other").ToArray)
+                 Assert.True(fMain.picScore.Visible And fIO.Cursor = Cursors.Default)
              End Sub)
     End Sub
 

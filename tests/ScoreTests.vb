@@ -78,7 +78,8 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J11: a clicked note is tied to the next note of its voice and pitch, and untied again.
+    ' J11: a clicked note is tied to the next note of its voice and pitch, and untied again. A
+    ' soprano tie bends above its notes and an alto tie below them.
     <Fact>
     Public Sub TieAndUntie()
         OnUi(Sub()
@@ -91,8 +92,16 @@ Public Class ScoreTests
                  Forms.frmBase.TieToolStripButton.PerformClick()
                  Assert.True(cNote.TieIndex(First) > 0)
                  Assert.Equal(cNote.TieIndex(First), cNote.TieIndexPre(Second))
+                 Assert.Equal(-1S, Tie.ULt(cNote.TieIndex(First)))
                  Forms.frmBase.TieToolStripButton.PerformClick()
                  Assert.Equal(0, cNote.TieIndex(First))
+                 Forms.frmBase.AltoToolStripButton.PerformClick()
+                 Key(fMain, Keys.D3)
+                 Dim Alto As Integer = MaxNotesIndex
+                 Key(fMain, Keys.D3)
+                 ClickNote(cNote.LocationX(Alto), cNote.LocationY(Alto))
+                 Forms.frmBase.TieToolStripButton.PerformClick()
+                 Assert.Equal(1S, Tie.ULt(cNote.TieIndex(Alto)))
              End Sub)
     End Sub
 
@@ -113,7 +122,8 @@ Public Class ScoreTests
     End Sub
 
     ' J5: an exercise's notes are frozen and unfrozen, then Initial Edit shortens it to 3 bars and
-    ' puts the notes back on the new layout.
+    ' puts the notes back on the new layout; a note of bar 4 is disabled, also when OK is first
+    ' refused for an empty ID, and the pointer goes on over the shorter score.
     <Fact>
     Public Sub FreezeUnfreezeAndInitialEdit()
         OnUi(Sub()
@@ -121,17 +131,29 @@ Public Class ScoreTests
                  NewScore(Nothing, Sub(d) d.chkExercises.Checked = True)
                  Key(fMain, Keys.X)
                  Dim n As Integer = MaxNotesIndex
+                 Click(collblPos(7), 2, 2)
+                 Key(fMain, Keys.X)
+                 Dim Past As Integer = MaxNotesIndex
+                 Dim HoverAt As New MouseEventArgs(MouseButtons.None, 0, CInt(NotesAreaX(7)), CInt(PositionY(45, 1)), 0)
+                 Dim Hover = Sub() Raise(fMain.picScore, "MouseMove", HoverAt)
+                 Hover()
                  Forms.frmBase.FreezeToolStripBtn.PerformClick()
                  Assert.True(cNote.Locked(n))
                  Assert.False(Score.UnLock)
                  Forms.frmBase.FreezeToolStripBtn.PerformClick()
                  Assert.False(cNote.Locked(n))
-                 WithDialog(Of dlgNew)(Sub() Forms.frmBase.EditToolStripBtn.PerformClick(),
-                                       Sub(d)
-                                           d.nudBars.Value = 3
-                                           d.OK_Button.PerformClick()
-                                       End Sub)
+                 Dim Shown = WithMessageBox(Sub() WithDialog(Of dlgNew)(Sub() Forms.frmBase.EditToolStripBtn.PerformClick(),
+                                                                        Sub(d)
+                                                                            d.nudBars.Value = 3
+                                                                            d.txtID.Text = ""
+                                                                            d.OK_Button.PerformClick()
+                                                                            d.txtID.Text = "Teacher1"
+                                                                            d.OK_Button.PerformClick()
+                                                                        End Sub), "OK", "OK", "OK")
+                 Assert.Equal(fMessage.StringWord(460), Shown(1))
                  Assert.Equal(3, Score.Bars)
+                 Assert.False(cNote.Enabled(Past))
+                 Hover()
                  Assert.Equal(Score.AreaCount, collblPos.Count)
                  Assert.True(cNote.Enabled(n))
                  Assert.Equal(NotesAreaX(1), cNote.LocationX(n))
@@ -141,7 +163,8 @@ Public Class ScoreTests
 
     ' J15: in the sample exercise, whose Modulation flag is set, the indicator's key-change label
     ' shows its whole text; right-clicking a chord label offers the keys; choosing G major from
-    ' area 3 on changes the key there, shows it, and spells F as F sharp.
+    ' area 3 on changes the key there, shows it, and spells F as F sharp; choosing it again keeps
+    ' it shown.
     <Fact>
     Public Sub ChangeKeyFromAnArea()
         OnUi(Sub()
@@ -159,6 +182,11 @@ Public Class ScoreTests
                  Assert.Equal({0S, 1S, 1S}, {Score.Tonality(2), Score.Tonality(3), Score.Tonality(Score.AreaCount)})
                  Assert.True(CType(colKeyLabel(3), Label).Visible)
                  Assert.Equal({77S, 78S}, {GetPitchNumber(49, False, 2), GetPitchNumber(49, False, 3)})
+                 ' Choosing G major there again keeps the key change shown.
+                 Click(colChordLabel(3), 2, 2, MouseButtons.Right)
+                 KeyBox.SelectedIndex = 4
+                 Raise(KeyBox, "DropDownClosed", EventArgs.Empty)
+                 Assert.True(CType(colKeyLabel(3), Label).Visible)
              End Sub)
     End Sub
 
