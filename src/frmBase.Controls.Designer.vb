@@ -50,5 +50,52 @@ Partial Class frmBase
     Friend WithEvents PlayToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PauseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents StopToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RealTimeRToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PackagePToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NoCorrectionNToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator14 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents DeleteFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents nudChordAssistant As System.Windows.Forms.NumericUpDown
+    Friend WithEvents nudCorrection As System.Windows.Forms.NumericUpDown
+    Friend WithEvents OptionOToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PlayTopToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
+    Friend WithEvents ContentsCToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents IndexIToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AboutAToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator15 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator16 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents AddLicenseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RemoveLicenseToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblLink As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents Label2 As System.Windows.Forms.Label
+    Friend WithEvents WebToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DeskTopHarmonySiteDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HarmonySiteHToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents lblLicenseMes As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents NaviToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NaviToolStripSeparatorMenu As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents lblAddLicense As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripbtnNew As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonOpen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SaveToolStripSplitButton As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ReplaceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AddToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripButtonPrintSetUp As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButtonPrint As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripbtnCorrect As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TieToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents SharpToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents FlatToolStripButton As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripBtnDelete As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripBtnPlayTop As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripBtnPlay As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripBtnPause As System.Windows.Forms.ToolStripButton
 
 End Class
