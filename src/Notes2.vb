@@ -53,16 +53,16 @@ Public Class Notes2
         '  ※ソプラノ・アルトとテナー・バスの重なり分については
         '       前の音符とVoiceを合わせる(ソプラノ・アルト:バス･テナー）
 
-        Dim sNoteVoice As Short
+        Dim sNoteArea As Short
         ' Returns 1 to 4 as listed above. It returns -2 for an upper-staff note inside both ranges
         ' that overlaps nothing, and -1 for such a lower-staff note. It can clear FixedVoice on
         ' the note, so a call changes state as well as reading it.
         Dim sNotePitch As Short
-        ' sNoteVoice holds the note's default value, which Load sets from NotesArea. Comparing it
+        ' sNoteArea holds the note's default value, which Load sets from NotesArea. Comparing it
         ' with cn(i) below means only notes in the same area count as overlapping. Position 35 and
         ' up is the upper staff; anything lower takes the lower branch, which only looks at notes
         ' at position 28 or below.
-        sNoteVoice = CShort(cNote(Index))
+        sNoteArea = CShort(cNote(Index))
         sNotePitch = cNote.PitchNumber(Index)
         Dim sPosition As Short = cNote.Position(Index)
         If sPosition >= 35 Then
@@ -80,7 +80,7 @@ Public Class Notes2
                     Dim cn As clsNotes = CType(colNotes(i), clsNotes)
                     With cn
                         If .Enabled(i) And Not .NoteIndex(i) = Index And .Position(i) > 0 Then
-                            If cn(i) = sNoteVoice And .Position(i) >= 35 Then
+                            If cn(i) = sNoteArea And .Position(i) >= 35 Then
                                 If .Position(i) > sPosition Then
                                     GetVoice = 3
                                 ElseIf .Position(i) < sPosition Then
@@ -123,7 +123,7 @@ Public Class Notes2
                 Dim cn As clsNotes = CType(colNotes(i), clsNotes)
                 With cn
                     If .Enabled(i) And Not .NoteIndex(i) = Index And .Position(i) > 0 Then
-                        If cn(i) = sNoteVoice And .Position(i) <= 28 Then
+                        If cn(i) = sNoteArea And .Position(i) <= 28 Then
                             If .Position(i) > sPosition Then
                                 GetVoice = 1
                             ElseIf .Position(i) < sPosition Then
@@ -189,11 +189,11 @@ Public Class Notes2
         Dim nSerchBase As Short = CShort((CInt(Score.IsBase(nArea)) + 1) * 3 + 1)
         'Voiceの検索範囲の設定
         Dim i As Short
-        Dim sAreaMax As Short = CShort(colNotes.Count)
+        Dim sNoteCount As Short = CShort(colNotes.Count)
         Dim cn As clsNotes
 
         Dim fDuration As Single
-        For i = 1 To sAreaMax
+        For i = 1 To sNoteCount
             cn = CType(colNotes.Item(i), clsNotes)
             With (cn)
                 If (.Enabled(i) And cn(i) = nArea And .Voice(i) = nSerchBase) Then
@@ -370,16 +370,16 @@ Public Class Notes2
                 If Score.IsExercises Then
                     Dim i As Integer
                     Dim iIndex As Integer
-                    Dim nSearch As Integer
+                    Dim nArea As Integer
                     Dim cn As clsNotes = Nothing
                     For i = 1 To colTNotes.Count
                         iIndex = CInt(colTNotesIndex.Item(i))
                         cn = CType(colTNotes.Item(i), clsNotes)
-                        nSearch = cNote(Index)
+                        nArea = cNote(Index)
                         With cn
-                            If cn(iIndex) = nSearch And .Enabled(iIndex) And Not _
+                            If cn(iIndex) = nArea And .Enabled(iIndex) And Not _
                                       .NoteIndex(iIndex) = Index And .Voice(iIndex) = _
-                                    CInt(Score.IsBase(nSearch)) + 4 + CInt(Score.IsBase(nSearch)) * 2 Then
+                                    CInt(Score.IsBase(nArea)) + 4 + CInt(Score.IsBase(nArea)) * 2 Then
                                 'LowBaseの変化
                                 If Not .Duration(iIndex) = fDuration Then
                                     fDuration = .Duration(iIndex)
@@ -861,7 +861,6 @@ Public Class Notes2
 
         '再描画されたエリアの音符の再描画(タイだった場合例外処理が必要）
         'Voiceも記録すればvisisblekをFalseは判定しないのだが設定できない
-        Dim nVoice As Short
 
         With cNote
             For n = 1 To colNotes.Count
@@ -872,9 +871,9 @@ Public Class Notes2
                     ' Notes with a negative (unassigned) voice are re-preset with 0, so their
                     ' voice is worked out again. Note_PreSet also pastes them.
                     If .Voice(n) < 0 Then
-                        nVoice = CShort(Note_PreSet(.NoteIndex(n), x, y, 0, Canvas))
+                        Note_PreSet(.NoteIndex(n), x, y, 0, Canvas)
                     Else
-                        nVoice = CShort(Note_PreSet(.NoteIndex(n), x, y, .Voice(n), Canvas))
+                        Note_PreSet(.NoteIndex(n), x, y, .Voice(n), Canvas)
                     End If
                 End If
             Next n
@@ -1274,7 +1273,7 @@ Public Class Notes2
         Dim bolAreaFull As Boolean
         Dim nPosition As Short = GetPosition(X, Y)
 
-        Dim nArea As Short = 0
+        Dim nVoice As Short = 0
         Dim bolCurrentArea(4) As Boolean
         CurInsertArea = 0
 
@@ -1285,17 +1284,17 @@ Public Class Notes2
 
             ' Pick the free voice in the current area for the staff clicked: 3 and 4 on the upper
             ' staff, 1 and 2 on the lower. Both taken means full (error 5); neither taken leaves
-            ' nArea at 0.
+            ' nVoice at 0.
             If nPosition >= 35 Then
                 If bolCurrentArea(3) Then
                     If bolCurrentArea(4) Then
                         bolAreaFull = True
                     Else
-                        nArea = 4
+                        nVoice = 4
                     End If
                 Else
                     If bolCurrentArea(4) Then
-                        nArea = 3
+                        nVoice = 3
                     End If
                 End If
             Else
@@ -1303,17 +1302,17 @@ Public Class Notes2
                     If bolCurrentArea(2) Then
                         bolAreaFull = True
                     Else
-                        nArea = 2
+                        nVoice = 2
                     End If
                 Else
                     If bolCurrentArea(2) Then
-                        nArea = 1
+                        nVoice = 1
                     End If
                 End If
             End If
 
             Dim nRet As Short
-            nRet = BadPosition(nPosition, NotesArea(X, Y), nArea)
+            nRet = BadPosition(nPosition, NotesArea(X, Y), nVoice)
             ' A full area is reported before any BadPosition error.
             If bolAreaFull Then
                 RangeError(5) : Exit Sub
@@ -1419,7 +1418,7 @@ Public Class Notes2
         If nFocusIndex > 0 Then
 
             With (cNote)
-                Dim sOldPosition As Integer = cNote(nFocusIndex)
+                Dim sOldArea As Integer = cNote(nFocusIndex)
                 Dim nStep As Integer = .Steps(nFocusIndex)
                 Dim sLayer As Integer = .Layer(nFocusIndex)
                 Dim sVoice As Short = .Voice(nFocusIndex)
@@ -1436,13 +1435,11 @@ Public Class Notes2
                     Beep()
                 End If
 
-                Dim nPitchNumberCheck As Short = GetPitchNumber(nPosition, False, sOldPosition)
-
                 '再描画（今回はtrue)
                 '条件を満たさない場合はUndoする
-                Dim sGetPosition As Short = BadPosition(nPosition, sOldPosition, sVoice)
+                Dim sGetPosition As Short = BadPosition(nPosition, sOldArea, sVoice)
                 ' -2 - +2じゃない範囲に移動するとボツ Y移動のみ
-                Dim bolUnionPosition As Boolean = BadPositionUD(nPosition, sOldPosition, sVoice)
+                Dim bolUnionPosition As Boolean = BadPositionUD(nPosition, sOldArea, sVoice)
                 ' 譜表上と下の両方にUnionPositionがある場所があるとボツ
 
                 If sGetPosition > 0 Or bolUnionPosition = True Then ' 譜表内に同じノートがある場合にリプレース
@@ -1478,7 +1475,7 @@ Public Class Notes2
                     End If
                 End If
 
-                .PitchNumber(nFocusIndex) = GetPitchNumber(nPosition, False, sOldPosition)
+                .PitchNumber(nFocusIndex) = GetPitchNumber(nPosition, False, sOldArea)
                 .Position(nFocusIndex) = nPosition
                 .LocationX(nFocusIndex) = X
                 .LocationY(nFocusIndex) = vPoint
@@ -1549,7 +1546,7 @@ Public Class Notes2
                     Dim cn As clsNotes = CType(colTNotes.Item(iPaste), clsNotes)
                     Dim TNotesIndex As Integer = CInt(colTNotesIndex.Item(iPaste))
                     With cn
-                        If .Enabled(TNotesIndex) And cn(TNotesIndex) = sOldPosition And .NoteIndex(TNotesIndex) <> nFocusIndex Then
+                        If .Enabled(TNotesIndex) And cn(TNotesIndex) = sOldArea And .NoteIndex(TNotesIndex) <> nFocusIndex Then
                             ChangeNotesColor(.NoteIndex(TNotesIndex), Brushes.Black, Canvas)
                         End If
                     End With
@@ -1586,12 +1583,6 @@ Public Class Notes2
     ''' Stores the coordinates only; nothing is drawn, so callers repaint.
     ''' </summary>
     Public Sub Move(ByVal Index As Integer, ByVal X As Single, ByVal Y As Single, ByVal Color As Brush)
-
-        Dim sMark As String
-        Dim Canvas As PictureBox
-
-        sMark = cNote.NotesName(Index)
-        Canvas = fMain.picScore
 
         '新しい座標・保存先のindexを設定
         cNote.LocationX(Index) = X
@@ -1788,14 +1779,10 @@ Public Class Notes2
         X = cNote.LocationX(Index)
         Dim Y As Single
         Y = cNote.LocationY(Index)
-        Dim sMark As String
-        sMark = cNote.NotesName(Index)
         Dim nDot As Short '付点の数
         nDot = cNote.Dot(Index)
         Dim Canvas As PictureBox
         Canvas = fMain.picScore
-        Dim nArea As Integer
-        nArea = GetAreaNumber(Index)
 
         Dim rect As RectangleF
         rect = New Rectangle(CInt(X), CInt(Y + NoteAdjustY), 0, 0)
@@ -1901,7 +1888,7 @@ Public Class Notes2
 
         '変更されたタイミング検索
         Dim nPosition As Short = GetPosition(X, Y)
-        Dim sVoice As Short = GetVoice(Index)
+        GetVoice(Index)
         Dim vSlideX As Single = 0
         Dim vSlideY As Single = 0
         Dim nLayer As Integer
@@ -1974,7 +1961,6 @@ Public Class Notes2
                 NewPreX = .LocationX(nLayer)
                 NewPreY = .LocationY(nLayer)
                 'Inverse colNote.Layer
-                Dim vSlide As Short = .Voice(nLayer)
                 Note_PreSet(nLayer, .Voice(nLayer))
                 ' Slide keeps each note's own shift: vSlideX for the partner, half of vSlideY for
                 ' this note. MouseUp, Note_Move and Delete subtract these to undo the pairing.
@@ -2082,7 +2068,6 @@ Public Class Notes2
                 'ChangeXでSlide分逆移動
                 NewPreX = .LocationX(nLayer) + vSlideX
                 NewPreY = .LocationY(nLayer)
-                Dim vSlide As Short = .Voice(nLayer)
                 Note_PreSet(nLayer, NewPreX, NewPreY, .Voice(nLayer), Canvas)
                 .Slide(nLayer) = vSlideX
                 .Layer(nLayer) = Index
@@ -2123,7 +2108,6 @@ Public Class Notes2
         ' Re-presets the nearest earlier note of the same voice in the bar when its duration no
         ' longer fits the gap to this note. If this note is disabled, it always does so. A note in
         ' the first slot of its bar has nothing before it.
-        Dim nBar As Integer = cNote.Bar(Index)
         Dim nPosition As Integer = (sArea - 1) Mod (Score.TimeSignature_Upper * Score.Resolution) + 1
         If nPosition > 1 Then
 
@@ -2183,7 +2167,6 @@ Public Class Notes2
 
         '変更時必要条件
         Dim sArea As Integer = cNote(Index)       ' ＸX座標（エリアインデックス）
-        Dim nBar As Integer = cNote.Bar(Index)
         Dim nPosition As Integer = (sArea - 1) Mod (Score.TimeSignature_Upper * Score.Resolution) + 1
         If nPosition > 1 Then
 
@@ -2246,7 +2229,7 @@ Public Class Notes2
         With cNote
             If colSharpFlat.Count > 0 And .Voice(Index) > 0 Then
                 Dim i As Integer
-                Dim sPosition As Short
+                Dim sFoundArea As Short
                 Dim nIndex As Integer
 
                 If .LinkItem(Index) > 0 Then
@@ -2262,8 +2245,8 @@ Public Class Notes2
                             Dim TNotesIndex As Integer = CInt(colTNotesIndex.Item(i))
                             With (cnTemp)
                                 If .Enabled(TNotesIndex) And .Position(TNotesIndex) = cn.Position And .LinkItem(TNotesIndex) > 0 Then
-                                    If cnTemp(TNotesIndex) > sPosition And cnTemp(TNotesIndex) < cNote(Index) Then
-                                        sPosition = CShort(cnTemp(TNotesIndex))
+                                    If cnTemp(TNotesIndex) > sFoundArea And cnTemp(TNotesIndex) < cNote(Index) Then
+                                        sFoundArea = CShort(cnTemp(TNotesIndex))
                                         nIndex = .NoteIndex(TNotesIndex)
                                     End If
                                 End If
@@ -2295,7 +2278,7 @@ Public Class Notes2
                     End If
                 End If
 
-                ' sPosition is not reset, so this search only takes notes after the area found
+                ' sFoundArea is not reset, so this search only takes notes after the area found
                 ' above.
                 i = 0
                 nIndex = 0
@@ -2306,18 +2289,18 @@ Public Class Notes2
                     With (cn)
                         ' Latest bar note at the same position that has an accidental, up to and
                         ' including this area.
-                        If .Enabled(TNotesIndex) And .Position(TNotesIndex) = cNote.Position(Index) And .LinkItem(TNotesIndex) > 0 And cn(TNotesIndex) > sPosition _
+                        If .Enabled(TNotesIndex) And .Position(TNotesIndex) = cNote.Position(Index) And .LinkItem(TNotesIndex) > 0 And cn(TNotesIndex) > sFoundArea _
                         And cn(TNotesIndex) <= cNote(Index) And .NoteIndex(TNotesIndex) <> cNote.NoteIndex(Index) Then
-                            sPosition = CShort(cn(TNotesIndex))
+                            sFoundArea = CShort(cn(TNotesIndex))
                             nIndex = .NoteIndex(TNotesIndex)
                         End If
                     End With
                 Next i
 
                 If nIndex > 0 Then 'シャープがある場合
-                    Dim nVoisceSub As Short
+                    Dim nPitchInterval As Short
 
-                    nVoisceSub = CShort(.PitchNumber(nIndex) - .PitchNumber(Index))
+                    nPitchInterval = .PitchNumber(nIndex) - .PitchNumber(Index)
 
                     Dim csTemp As SharpFlat = CType(colSharpFlat(cNote.LinkItem(nIndex)), SharpFlat)
 
@@ -2325,10 +2308,10 @@ Public Class Notes2
                     ' the pitch moves by the same interval and the note links to that accidental;
                     ' e.g. pitches 61 and 60 add 1.
                     If Not .Voice(nIndex) = .Voice(Index) Then
-                        cSharpFlat.HalfInterval(csTemp.Name, Index, nVoisceSub)
+                        cSharpFlat.HalfInterval(csTemp.Name, Index, nPitchInterval)
                         HalfCheck = Index
                     Else
-                        .PitchNumber(Index) += nVoisceSub
+                        .PitchNumber(Index) += nPitchInterval
                         .LinkOther(Index) = csTemp.Index
                     End If
                 Else
@@ -2414,7 +2397,7 @@ Public Class Notes2
             '後の部分(タイの一個めだけ変化した場合)
             'BackAreaResize & Rectangle
             rect = _
-                New Rectangle(CInt(StepWidth + 20 + 1), CInt(Y - vHeight), CInt(Canvas.Width - (StepWidth + 20)), CInt(vHeight * 2))
+                New Rectangle(StepWidth + 20 + 1, CInt(Y - vHeight), Canvas.Width - (StepWidth + 20), CInt(vHeight * 2))
             flagGraphics.FillRectangle(Brushes.White, rect)
 
             'Newを求める
@@ -2459,17 +2442,17 @@ Public Class Notes2
     Private Function GetDuration(ByVal Index As Integer, ByVal Voice As Short) As Single
 
         'Note_PreSet SetNotJaryo
-        Dim NotesArea As Short = CShort(Score.TimeSignature_Upper * Score.Resolution)
+        Dim sAreasPerBar As Short = Score.TimeSignature_Upper * Score.Resolution
         ' Gives the length from this note to the next note of the same voice in its bar, or to the
-        ' bar end. The local NotesArea (slots per bar) hides the NotesArea function here. Example:
+        ' bar end. sAreasPerBar holds the slots per bar. Example:
         ' 4/4 with Resolution 2 gives 8 slots, 1.0 per bar and 0.125 per slot; area 3 with the
         ' next note at 5 gives 0.25.
         Dim NotesLength As Single = CSng(Score.TimeSignature_Upper * _
             (1.0 / Score.TimeSignature_Lower))
-        Dim nLengthInterval As Single = NotesLength / NotesArea
+        Dim nLengthInterval As Single = NotesLength / sAreasPerBar
         Dim sArea As Integer = cNote(Index)
-        Dim sPosition As Short = CShort((sArea - 1) Mod NotesArea + 1)
-        Dim nBar As Short = CShort((sArea - 1) \ NotesArea + 1)
+        Dim sPosition As Short = CShort((sArea - 1) Mod sAreasPerBar + 1)
+        Dim nBar As Short = CShort((sArea - 1) \ sAreasPerBar + 1)
         Dim sNextArea As Short
 
         For i As Integer = 1 To colNotes.Count
