@@ -458,7 +458,7 @@ Public Module Module3
 
     ' The name of a written note whose line carries a sign UpDown semitones from the key's pitch.
     Public Function GetNoteString(ByVal PitchNumber As Short, ByVal Area As Integer, ByVal UpDown As Short, ByVal SignName As String) As String
-        Dim StepIndex As Integer = StepOf(GetPosition(CShort(PitchNumber - UpDown), 3, CShort(Area)))
+        Dim StepIndex As Integer = StepOf(GetPosition(PitchNumber - UpDown, 3, CShort(Area)))
         Return NoteName(StepIndex, PitchNumber - KeyPitch(StepIndex, 0))
     End Function
 
@@ -650,9 +650,9 @@ Public Module Module3
     ' barlines and slot layout, the per-area labels and boxes, and resets the note collections.
     ' With IsNew False the chord labels are restored from colChordLabelTemp.
     Public Sub Score_Initialize(ByVal Canvas As PictureBox, ByVal IsNew As Boolean)
-        Dim B2 As Integer = Math.Max(Score.TimeSignature_Upper * Score.Resolution, 1)
+        Dim AreasPerBar As Integer = Math.Max(Score.TimeSignature_Upper * Score.Resolution, 1)
         Dim Header As Single = 60 + 7 * Math.Abs(TonalityOf(0)) + 20
-        Dim BarWidth As Single = NoteWidth * (B2 + 0.5F)
+        Dim BarWidth As Single = NoteWidth * (AreasPerBar + 0.5F)
         Dim BarsPerRow As Integer
         Dim a, Bar, Row, i As Integer
         Dim X, Y1, Y2 As Single
@@ -750,9 +750,9 @@ Public Module Module3
         Dim DisplayIndex As Short = User.LanguageMusical
         If DisplayIndex = 2 Then DisplayIndex = 0
         For a = 1 To Score.AreaCount
-            Bar = (a - 1) \ B2 + 1
+            Bar = (a - 1) \ AreasPerBar + 1
             Row = (Bar - 1) \ BarsPerRow + 1
-            X = LeftMargin + Header + ((Bar - 1) Mod BarsPerRow) * BarWidth + NoteWidth * 3 / 4 + NoteWidth * ((a - 1) Mod B2)
+            X = LeftMargin + Header + ((Bar - 1) Mod BarsPerRow) * BarWidth + NoteWidth * 3 / 4 + NoteWidth * ((a - 1) Mod AreasPerBar)
             AreaX(a) = X
             AreaRow(a) = CShort(Row)
 
@@ -769,7 +769,7 @@ Public Module Module3
             Canvas.Controls.Add(lblPos)
             collblPos.Add(lblPos)
 
-            Dim cLabel As New ChordLabel(a, Bar, ((a - 1) Mod B2) \ Score.Resolution + 1, Row, X - NoteWidth / 2, NoteWidth)
+            Dim cLabel As New ChordLabel(a, Bar, ((a - 1) Mod AreasPerBar) \ Score.Resolution + 1, Row, X - NoteWidth / 2, NoteWidth)
             With cLabel
                 .AutoSize = False
                 .TextAlign = ContentAlignment.MiddleCenter

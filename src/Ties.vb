@@ -316,8 +316,8 @@ Public Class Ties
             ' anything else in that band.
             flagGraphics.FillRectangle(Brushes.White, rr)
 
-            Dim laStep As Short = NotesArea(X2, Y2)
-            Dim LeftNoteX = NotesAreaX(laStep - 1)
+            Dim EndArea As Short = NotesArea(X2, Y2)
+            Dim LeftNoteX = NotesAreaX(EndArea - 1)
 
             w = StepWidth + 20 - LeftNoteX + NoteWidth * 3 / 4
             degrees1 = 1000.0F / w
@@ -344,7 +344,7 @@ Public Class Ties
         tiePen.Dispose()
     End Sub
     Public Sub Draw_Tie(ByVal Index As Integer, ByVal Canvas As PictureBox)
-        Dim degrees0, degrees1, degrees2, arcHeight As Single
+        Dim degrees1, degrees2, arcHeight As Single
         Dim X1, Y1 As Single
         Dim paint As System.Drawing.Graphics
         Dim w As Single
@@ -356,7 +356,6 @@ Public Class Ties
 
         w = Width1(Index) : arcHeight = Height(Index)
         degrees2 = DegreeStart1(Index) : degrees1 = DegreeLength1(Index)
-        degrees0 = 1000.0F / w
 
         paint = Canvas.CreateGraphics
         ' The arc is drawn on the live canvas for immediate display and on flagGraphics so that it

@@ -79,10 +79,10 @@ Public Class frmMain
         Dim PreChords As Collection
         Dim NextChords As Collection
         Dim cChordIndex As Integer
-        Dim pPrea As Integer
-        Dim pPreb As Integer
-        Dim pPrec As Integer
-        Dim pArea As Integer
+        Dim PreBar As Integer
+        Dim PreBeat As Integer
+        Dim PreChordIndex As Integer
+        Dim OtherChordIndex As Integer
         Dim pBeat As Integer
         Dim pBar As Integer
         Dim Result As Short
@@ -90,14 +90,14 @@ Public Class frmMain
         Dim ChordLabel As ChordLabel
         Dim ThisLabel As ChordLabel
         Dim NextLabel As ChordLabel
-        Dim Parm1 As Short
+        Dim CheckVoice As Short
         ChordBox = colChordBox(BoxIndex)
         ChordLabel = colChordLabel(BoxIndex)
 
         If Score.IsExercises Then
-            ' With IsBase as a Boolean, True gives 1 and False gives 4. Outside exercises Parm1
+            ' With IsBase as a Boolean, True gives 1 and False gives 4. Outside exercises CheckVoice
             ' stays 0. It is passed as the filter to GetAreaChordCollection.
-            Parm1 = 4 + (Score.IsBase(Area) * 3)
+            CheckVoice = 4 + (Score.IsBase(Area) * 3)
         End If
         ChordBox.Items.Clear()
         With ChordLabel
@@ -115,7 +115,7 @@ Public Class frmMain
                         Step1 = True
                     End If
                 Else
-                    Chords = cCorrect.GetAreaChordCollection(Area, Parm1) 'Area Function
+                    Chords = cCorrect.GetAreaChordCollection(Area, CheckVoice) 'Area Function
                     If Chords.Count > 0 Then
                         ' Pass i = 0 reaches Change_ChordBox before any chord is read, for the
                         ' list's leading entry; chords are read 1-based from i = 1.
@@ -129,21 +129,20 @@ Public Class frmMain
                                 ' At level 2 a candidate must follow the previous area's chord.
                                 ' Only Result 0 lets a candidate into the list.
                                 If frmBase.nudChordAssistant.Value > 1 Then
-                                    pPrec = PreChord(Area, 0)
-                                    pPrea = PreChord(Area, 1)
-                                    pPreb = PreChord(Area, 3)
-                                    If pPrec > 0 Then 'Area Function
-                                        Result = cCorrect.ChordSequence(pPrec, ChordIndex, pPrea, ThisLabel.Bar, pPreb, ThisLabel.Beat)
+                                    PreChordIndex = PreChord(Area, 0)
+                                    PreBar = PreChord(Area, 1)
+                                    PreBeat = PreChord(Area, 3)
+                                    If PreChordIndex > 0 Then 'Area Function
+                                        Result = cCorrect.ChordSequence(PreChordIndex, ChordIndex, PreBar, ThisLabel.Bar, PreBeat, ThisLabel.Beat)
                                     ElseIf Area > 1 Then
-                                        PreChords = New Collection
-                                        PreChords = cCorrect.GetAreaChordCollection(PreChord(Area, 2), Parm1) 'Area Function
+                                        PreChords = cCorrect.GetAreaChordCollection(PreChord(Area, 2), CheckVoice) 'Area Function
                                         If PreChords.Count > 0 Then
                                             For cChordIndex = 1 To PreChords.Count
                                                 Chord2 = PreChords(cChordIndex)
                                                 With Chord2
-                                                    pArea = .Index 'ChordFunction
+                                                    OtherChordIndex = .Index 'ChordFunction
                                                 End With
-                                                Result = cCorrect.ChordSequence(pArea, ChordIndex, pPrea, ThisLabel.Bar, pPreb, ThisLabel.Beat)
+                                                Result = cCorrect.ChordSequence(OtherChordIndex, ChordIndex, PreBar, ThisLabel.Bar, PreBeat, ThisLabel.Beat)
                                                 If Result = 0 Then
                                                     Exit For
                                                 End If
@@ -168,16 +167,15 @@ Public Class frmMain
                                             End If
                                         Next
                                         If Area1 > 0 Then
-                                            NextChords = New Collection
-                                            NextChords = cCorrect.GetAreaChordCollection(Area1, Parm1)   'Area Function
+                                            NextChords = cCorrect.GetAreaChordCollection(Area1, CheckVoice)   'Area Function
                                             If NextChords.Count > 0 Then
                                                 For cChordIndex = 1 To NextChords.Count
                                                     Chord2 = NextChords(cChordIndex)
                                                     With Chord2
-                                                        pArea = .Index 'ChordFunction
+                                                        OtherChordIndex = .Index 'ChordFunction
 
                                                     End With
-                                                    Result = cCorrect.ChordSequence(ChordIndex, pArea, ThisLabel.Bar, Bar, ThisLabel.Beat, Beat)
+                                                    Result = cCorrect.ChordSequence(ChordIndex, OtherChordIndex, ThisLabel.Bar, Bar, ThisLabel.Beat, Beat)
                                                     If Result = 0 Then
                                                         Exit For
                                                     End If
@@ -227,7 +225,7 @@ Public Class frmMain
     End Sub
 
     Public Sub Correct(ByVal Index As Integer)
-        Dim Area As Integer
+        Dim CorrectIndex As Integer
         Dim i As Integer
         Dim CorrectItem As Correct
         Dim Bar As Integer
@@ -248,8 +246,8 @@ Public Class frmMain
                     If CheckNotePitch(CorrectArea) = 4 Then
                         TimerCorrect.Enabled = True
                     Else
-                        For Area = 1 To colCorrect.Count
-                            CorrectItem = colCorrect.Item(Area)
+                        For CorrectIndex = 1 To colCorrect.Count
+                            CorrectItem = colCorrect.Item(CorrectIndex)
                             With CorrectItem
                                 If .CheckArea1 = CorrectArea Or .CheckArea2 = CorrectArea Then
                                     .Enabled = False
@@ -538,7 +536,7 @@ Public Class frmMain
     End Sub
 
     Public Sub KeyBox_DropDownClosed(ByVal sender As ComboBox, ByVal e As System.EventArgs)
-        Dim Area As Short
+        Dim KeyRow As Short
         Dim KeyBox As ComboBox
         Dim KeyLabel As Label
         Dim newKey As Label
@@ -549,17 +547,17 @@ Public Class frmMain
         KeyBox = sender
         KeyLabel = CType(colKeyLabel(KeyBox.Tag), Label)
         ' The blank entry gives -1, and then nothing changes.
-        Area = KeyBox.SelectedIndex - 1
+        KeyRow = KeyBox.SelectedIndex - 1
         DisplayIndex = User.LanguageMusical
         ' For this label, language value 2 uses slot 0.
         If DisplayIndex = 2 Then
             DisplayIndex = 0
         End If
-        If Area >= 0 Then
+        If KeyRow >= 0 Then
             ' KeyBox.Tag is the area index. The label is shown only when the choice differs from
             ' the key of the preceding area (Tag - 1).
-            If Score.Tonality(KeyBox.Tag - 1) <> BoxTonality(Area, 0) Or (Not Score.IsMinor(KeyBox.Tag - 1) = BoxTonality(Area, 1)) Then
-                KeyLabel.Text = fIndicator.KeyString(BoxTonality(Area, 0), BoxTonality(Area, 1)).Substring(DisplayIndex * 5, 5).TrimEnd
+            If Score.Tonality(KeyBox.Tag - 1) <> BoxTonality(KeyRow, 0) Or (Not Score.IsMinor(KeyBox.Tag - 1) = BoxTonality(KeyRow, 1)) Then
+                KeyLabel.Text = fIndicator.KeyString(BoxTonality(KeyRow, 0), BoxTonality(KeyRow, 1)).Substring(DisplayIndex * 5, 5).TrimEnd
                 KeyLabel.Visible = True
             Else
                 KeyLabel.Visible = False
@@ -569,15 +567,15 @@ Public Class frmMain
             ' later key changes stay intact.
             For i = KeyBox.Tag To Score.AreaCount
                 With CType(colKeyLabel(i), Label)
-                    If i > KeyBox.Tag And Score.Tonality(i) = BoxTonality(Area, 0) And Score.IsMinor(i) = BoxTonality(Area, 1) Then
+                    If i > KeyBox.Tag And Score.Tonality(i) = BoxTonality(KeyRow, 0) And Score.IsMinor(i) = BoxTonality(KeyRow, 1) Then
                         .Visible = False
                         Exit Sub
                     Else
                         If .Visible = True And i > KeyBox.Tag Then
                             Exit Sub
                         Else
-                            Score.Tonality(i) = BoxTonality(Area, 0)
-                            Score.IsMinor(i) = BoxTonality(Area, 1)
+                            Score.Tonality(i) = BoxTonality(KeyRow, 0)
+                            Score.IsMinor(i) = BoxTonality(KeyRow, 1)
                         End If
                     End If
                 End With
@@ -586,11 +584,11 @@ Public Class frmMain
     End Sub
     ''' <summary>
     ''' Code 0 gives black and no tooltip; 1 gives magenta with word 208; 2 gives magenta with word
-    ''' 209. ColorWhite holds Magenta. CheckForeColor is stored so MouseLeave can restore the colour
+    ''' 209. CheckForeColor is stored so MouseLeave can restore the colour
     ''' after the green hover text.
     ''' </summary>
     Public Sub ChordColor(ByVal CheckChordLabel As ChordLabel, ByVal CheckNum As Short)
-        Dim ColorWhite As Color = Color.Magenta
+        Dim ColorMagenta As Color = Color.Magenta
         Dim ColorBlack As Color = Color.Black
         With CheckChordLabel
             Select Case CheckNum
@@ -599,12 +597,12 @@ Public Class frmMain
                     .CheckForeColor = ColorBlack
                     ToolTip1.SetToolTip(CheckChordLabel, "")
                 Case 1
-                    .ForeColor = ColorWhite
-                    .CheckForeColor = ColorWhite
+                    .ForeColor = ColorMagenta
+                    .CheckForeColor = ColorMagenta
                     ToolTip1.SetToolTip(CheckChordLabel, fMessage.StringWord(208))
                 Case 2
-                    .ForeColor = ColorWhite
-                    .CheckForeColor = ColorWhite
+                    .ForeColor = ColorMagenta
+                    .CheckForeColor = ColorMagenta
                     ToolTip1.SetToolTip(CheckChordLabel, fMessage.StringWord(209))
             End Select
         End With
@@ -709,7 +707,7 @@ Public Class frmMain
     Private Sub frmMain_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
 
         Dim CheckIndex As Integer
-        Dim pArea As String
+        Dim VoiceName As String
         Dim Voice As Short
         Dim VoiceCheck As Integer
         Dim Area As Integer
@@ -737,10 +735,10 @@ Public Class frmMain
                             cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, -1, CheckIndex), CurNoteIndex, -1)
                         End If
                         Exit Sub
-                    ' e.Shift And 51 is 51 (Keys.D3) while Shift is held, because True is -1 with
+                    ' e.Shift And Keys.D3 is Keys.D3 (51) while Shift is held, because True is -1 with
                     ' all bits set, and 0 otherwise. So Shift+3 raises the note here, and a plain
                     ' 3 falls through to pitch entry below.
-                    Case e.Shift And 51
+                    Case e.Shift And Keys.D3
                         If cSharpFlat.HalfNote(CurNoteIndex, 1, CheckIndex) <> "" And cNote.Voice(CurNoteIndex) > 0 Then
                             cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurNoteIndex, 1, CheckIndex), CurNoteIndex, 1)
                         End If
@@ -764,7 +762,7 @@ Public Class frmMain
             End If
             If CurInsertArea > 0 And CurInsertArea <= Score.AreaCount Then
                 Area = CurInsertArea
-                pArea = ""
+                VoiceName = ""
                 ' The indicator's voice, if set, is used. Otherwise the first empty voice is
                 ' taken: from Soprano down in exercises with a given bass, from Bass up in other
                 ' exercises, and from Soprano down in free scores.
@@ -775,15 +773,15 @@ Public Class frmMain
                         For VoiceCheck = 4 To 1 Step -1
                             Select Case VoiceCheck
                                 Case 1
-                                    pArea = "Bass"
+                                    VoiceName = "Bass"
                                 Case 2
-                                    pArea = "Tenor"
+                                    VoiceName = "Tenor"
                                 Case 3
-                                    pArea = "Alto"
+                                    VoiceName = "Alto"
                                 Case 4
-                                    pArea = "Soprano"
+                                    VoiceName = "Soprano"
                             End Select
-                            If CurrentArea(Area, pArea) = 0 Then
+                            If CurrentArea(Area, VoiceName) = 0 Then
                                 Voice = VoiceCheck
                                 Exit For
                             End If
@@ -792,15 +790,15 @@ Public Class frmMain
                         For VoiceCheck = 1 To 4
                             Select Case VoiceCheck
                                 Case 1
-                                    pArea = "Bass"
+                                    VoiceName = "Bass"
                                 Case 2
-                                    pArea = "Tenor"
+                                    VoiceName = "Tenor"
                                 Case 3
-                                    pArea = "Alto"
+                                    VoiceName = "Alto"
                                 Case 4
-                                    pArea = "Soprano"
+                                    VoiceName = "Soprano"
                             End Select
-                            If CurrentArea(Area, pArea) = 0 Then
+                            If CurrentArea(Area, VoiceName) = 0 Then
                                 Voice = VoiceCheck
                                 Exit For
                             End If
@@ -810,15 +808,15 @@ Public Class frmMain
                     For VoiceCheck = 4 To 1 Step -1
                         Select Case VoiceCheck
                             Case 1
-                                pArea = "Bass"
+                                VoiceName = "Bass"
                             Case 2
-                                pArea = "Tenor"
+                                VoiceName = "Tenor"
                             Case 3
-                                pArea = "Alto"
+                                VoiceName = "Alto"
                             Case 4
-                                pArea = "Soprano"
+                                VoiceName = "Soprano"
                         End Select
-                        If CurrentArea(Area, pArea) = 0 Then
+                        If CurrentArea(Area, VoiceName) = 0 Then
                             Voice = VoiceCheck
                             Exit For
                         End If
@@ -829,17 +827,17 @@ Public Class frmMain
 
                     Select Case Voice - 1
                         Case 0
-                            pArea = "Bass"
+                            VoiceName = "Bass"
                         Case 1
-                            pArea = "Tenor"
+                            VoiceName = "Tenor"
                         Case 2
-                            pArea = "Alto"
+                            VoiceName = "Alto"
                         Case 3
-                            pArea = "Soprano"
+                            VoiceName = "Soprano"
                     End Select
 
                     ' If the chosen voice already has a note in this area, nothing is inserted.
-                    If CurrentArea(Area, pArea) > 0 Then
+                    If CurrentArea(Area, VoiceName) > 0 Then
                         Exit Sub
                     Else
                         ' Voices 1 and 2 give 0 and voices 3 and 4 give 1. So the key row yields
@@ -1080,17 +1078,17 @@ Public Class frmMain
     ''' Holds the last snapped Y of a drag, so Note.MouseMove runs only when that value changes. It
     ''' is reset to 0 when no note is being dragged.
     ''' </summary>
-    Dim i As Single
+    Dim LastDragY As Single
     Private Sub picScore_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picScore.MouseMove
         Dim index As Integer
         Dim Area As Integer
-        Dim Position As Short
+        Dim PointerPitch As Short
         Dim PitchNum As Short
         Dim staffno As Short
-        Dim Basepitch As Short
+        Dim NotePosition As Short
         Dim CurPos As Short
         Dim notestring As String
-        Dim shtrp1 As SharpFlat
+        Dim LinkedSign As SharpFlat
         Dim updwn As Short
         Dim ChordLabel As ChordLabel
         Dim Label As Object
@@ -1104,10 +1102,10 @@ Public Class frmMain
                     picScore.Cursor = Cursors.No
                 Else
                     picScore.Cursor = Cursors.Hand
-                    If NotesAreaY(e.Y) <> i Then
-                        i = NotesAreaY(e.Y)
-                        Note.MouseMove(DownX, i, picScore)
-                        CurPosLabel.Text = GetNoteString(GetPitchNumber(GetPosition(e.X, i), False, Area), Area).Substring(User.LanguageMusical * 5, 5).TrimEnd
+                    If NotesAreaY(e.Y) <> LastDragY Then
+                        LastDragY = NotesAreaY(e.Y)
+                        Note.MouseMove(DownX, LastDragY, picScore)
+                        CurPosLabel.Text = GetNoteString(GetPitchNumber(GetPosition(e.X, LastDragY), False, Area), Area).Substring(User.LanguageMusical * 5, 5).TrimEnd
 
                     End If
 
@@ -1115,7 +1113,7 @@ Public Class frmMain
                 End If
 
             Else
-                i = 0
+                LastDragY = 0
                 index = Note.GetIndex(e.X, e.Y)
                 If index > 0 Then
                     fIndicator.LFPath.Text = "Voice=" & colNotes.Item(index).nVoice
@@ -1129,20 +1127,20 @@ Public Class frmMain
                         End If
                         PitchNum = cNote.PitchNumber(index)
                         CurPos = GetPosition(e.X, e.Y)
-                        Position = GetPitchNumber(CurPos, False, Area)
-                        Basepitch = cNote.Position(index)
-                        If CurPos = Basepitch Then
+                        PointerPitch = GetPitchNumber(CurPos, False, Area)
+                        NotePosition = cNote.Position(index)
+                        If CurPos = NotePosition Then
                             If cNote.LinkItem(index) > 0 Or cNote.LinkOther(index) > 0 Then
                                 If cNote.LinkItem(index) > 0 Then
-                                    shtrp1 = colSharpFlat.Item(cNote.LinkItem(index))
-                                    updwn = shtrp1.UpDown
+                                    LinkedSign = colSharpFlat.Item(cNote.LinkItem(index))
+                                    updwn = LinkedSign.UpDown
                                 Else
-                                    shtrp1 = colSharpFlat.Item(cNote.LinkOther(index))
-                                    updwn = shtrp1.UpDown
+                                    LinkedSign = colSharpFlat.Item(cNote.LinkOther(index))
+                                    updwn = LinkedSign.UpDown
                                 End If
-                                notestring = GetNoteString(PitchNum, Area, updwn, shtrp1.Name).Substring(User.LanguageMusical * 5, 5).TrimEnd
+                                notestring = GetNoteString(PitchNum, Area, updwn, LinkedSign.Name).Substring(User.LanguageMusical * 5, 5).TrimEnd
                             Else
-                                notestring = GetNoteString(Position, Area).Substring(User.LanguageMusical * 5, 5).TrimEnd
+                                notestring = GetNoteString(PointerPitch, Area).Substring(User.LanguageMusical * 5, 5).TrimEnd
                             End If
                             CurPosLabel.Text = notestring
                         End If
@@ -1283,27 +1281,27 @@ Public Class frmMain
     End Sub
     Private Sub PlayToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PlayToolStripMenuItem.Click
         Dim Pos As Short
-        Dim lblVoice As Label
+        Dim PosLabel As Label
 
         Call fControl.Stop_Music()
         ' The source control's Tag is the area index.
-        lblVoice = PlayContextMenuStrip.SourceControl
+        PosLabel = PlayContextMenuStrip.SourceControl
         If CurInsertArea > 0 Then
             Call CheckNotePitch(CurInsertArea)
         End If
-        StartPlayArea = lblVoice.Tag
-        CurInsertArea = lblVoice.Tag
-        lblVoice.BackColor = clrCurInsert
+        StartPlayArea = PosLabel.Tag
+        CurInsertArea = PosLabel.Tag
+        PosLabel.BackColor = clrCurInsert
 
         Call fControl.Play_Music(StartPlayArea)
     End Sub
     Private Function HalfCadence(ByVal Area As Integer) As Boolean
         Dim CadenceChord As Chord
-        Dim Tonality As Short
-        Dim ChordLabel As Collection
-        Dim pIndexNoteLabel As Collection
+        Dim KeyOffset As Short
+        Dim AreaNotes As Collection
+        Dim AreaNoteIndexes As Collection
         Dim clsNote As clsNotes
-        Dim pPosition As Short
+        Dim Found As Short
         Dim PlusMinus As Short
         Dim index As Integer
         Dim next1 As Integer
@@ -1318,9 +1316,9 @@ Public Class frmMain
         ' Semitone offset of the key: Tonality * 7, minus 3 in minor. Example, Tonality 2 in
         ' major: 14, and pitch 62 gives (62 + 60 - 14) Mod 12 = 0. The +60 keeps the dividend
         ' positive, since VB Mod keeps the dividend's sign.
-        Tonality = Score.Tonality(Area) * 7 + Score.IsMinor(Area) * 3
-        ChordLabel = New Collection
-        pIndexNoteLabel = New Collection
+        KeyOffset = Score.Tonality(Area) * 7 + Score.IsMinor(Area) * 3
+        AreaNotes = New Collection
+        AreaNoteIndexes = New Collection
         PlusMinus = (Score.IsBase(Area) + 1) * 3 + 1
         HalfCadence = False
         ' Collects the enabled notes of the area. A keyed Add throws if the same NoteIndex is
@@ -1330,55 +1328,55 @@ Public Class frmMain
 
             With clsNote
                 If .Enabled(next1) And clsNote(next1) = Area Then
-                    ChordLabel.Add(clsNote, .NoteIndex(next1))
-                    pIndexNoteLabel.Add(.NoteIndex(next1))
+                    AreaNotes.Add(clsNote, .NoteIndex(next1))
+                    AreaNoteIndexes.Add(.NoteIndex(next1))
                 End If
             End With
         Next
 
         ' An empty area falls back to the notes of earlier areas in the same bar.
-        If ChordLabel.Count = 0 Then
+        If AreaNotes.Count = 0 Then
 
             For next2 = 1 To colNotes.Count
                 clsNote = colNotes.Item(next2)
                 With clsNote
                     If .Enabled(next2) And .Bar(next2) = BarsForArea(Area) And clsNote(next2) < Area Then
-                        ChordLabel.Add(clsNote, .NoteIndex(next2))
-                        pIndexNoteLabel.Add(.NoteIndex(next2))
+                        AreaNotes.Add(clsNote, .NoteIndex(next2))
+                        AreaNoteIndexes.Add(.NoteIndex(next2))
                     End If
                 End With
             Next
         End If
-        For next3 = 1 To ChordLabel.Count
-            clsNote = ChordLabel.Item(next3)
+        For next3 = 1 To AreaNotes.Count
+            clsNote = AreaNotes.Item(next3)
             With clsNote
                 ' With a given bass, the bass note must be degree CadenceChord(0). Otherwise the
                 ' soprano must match one of CadenceChord(1) to CadenceChord(5).
                 If Score.IsBase(Area) Then
-                    If (.Voice(pIndexNoteLabel(next3)) = 1) And ((.PitchNumber(pIndexNoteLabel(next3)) + 60 - Tonality) Mod 12 = CadenceChord(0)) Then
-                        pPosition = 1
+                    If (.Voice(AreaNoteIndexes(next3)) = 1) And ((.PitchNumber(AreaNoteIndexes(next3)) + 60 - KeyOffset) Mod 12 = CadenceChord(0)) Then
+                        Found = 1
                     End If
                 Else
                     For next4 = 1 To 5
-                        If (.Voice(pIndexNoteLabel(next3)) = 4) And (((.PitchNumber(pIndexNoteLabel(next3)) + 60 - Tonality) Mod 12) = CadenceChord(next4)) Then
-                            pPosition = 1
+                        If (.Voice(AreaNoteIndexes(next3)) = 4) And (((.PitchNumber(AreaNoteIndexes(next3)) + 60 - KeyOffset) Mod 12) = CadenceChord(next4)) Then
+                            Found = 1
                         End If
                     Next
                 End If
             End With
         Next
 
-        If pPosition = 1 Then
+        If Found = 1 Then
             Return True
         End If
     End Function
 
     Private Sub BreakContextMenuStrip_Opening(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles BreakContextMenuStrip.Opening
-        Dim Index As Short
+        Dim ItemCount As Short
         Dim ChordLabel As ChordLabel
         Dim menuitemBreak As ToolStripMenuItem
-        Dim Menuitem As ToolStripMenuItem
         Dim menuitemLock As ToolStripMenuItem
+        Dim menuitemUnlock As ToolStripMenuItem
         Dim fmessage1 As frmMessage
 
         ' The menu exists only in edit-new mode without change-key. A locked label offers only
@@ -1389,13 +1387,13 @@ Public Class frmMain
             ChordLabel = BreakContextMenuStrip.SourceControl
             With fMessage
                 If ChordLabel.Locked Then
-                    menuitemLock = New ToolStripMenuItem
-                    menuitemLock.Text = .StringDisplay(71)
-                    menuitemLock.Tag = "UnLock"
-                    BreakContextMenuStrip.Items.Add(menuitemLock)
+                    menuitemUnlock = New ToolStripMenuItem
+                    menuitemUnlock.Text = .StringDisplay(71)
+                    menuitemUnlock.Tag = "UnLock"
+                    BreakContextMenuStrip.Items.Add(menuitemUnlock)
 
-                    AddHandler menuitemLock.Click, AddressOf BreakToolStripMenuItem_Click
-                    Index += 1
+                    AddHandler menuitemUnlock.Click, AddressOf BreakToolStripMenuItem_Click
+                    ItemCount += 1
                 Else
                     If HalfCadence(ChordLabel.Area) Then
                         menuitemBreak = New ToolStripMenuItem
@@ -1408,21 +1406,21 @@ Public Class frmMain
                         End If
                         AddHandler menuitemBreak.Click, AddressOf BreakToolStripMenuItem_Click
                         BreakContextMenuStrip.Items.Add(menuitemBreak)
-                        Index += 1
+                        ItemCount += 1
                     End If
 
 
                     If CurrentArea(ChordLabel.Area, "NoteCount") = 0 Then
-                        Menuitem = New ToolStripMenuItem
-                        Menuitem.Text = .StringDisplay(70)
-                        Menuitem.Tag = "Lock"
-                        BreakContextMenuStrip.Items.Add(Menuitem)
-                        AddHandler Menuitem.Click, AddressOf BreakToolStripMenuItem_Click
-                        Index += 1
+                        menuitemLock = New ToolStripMenuItem
+                        menuitemLock.Text = .StringDisplay(70)
+                        menuitemLock.Tag = "Lock"
+                        BreakContextMenuStrip.Items.Add(menuitemLock)
+                        AddHandler menuitemLock.Click, AddressOf BreakToolStripMenuItem_Click
+                        ItemCount += 1
                     End If
                 End If
             End With
-            If Index = 0 Then
+            If ItemCount = 0 Then
                 e.Cancel = True
             End If
         Else
