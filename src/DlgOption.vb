@@ -58,7 +58,7 @@ Public Class DlgOption
         cmbDisplay.Items.Add(fMessage.StringDisplay(1))
         cmbMusical.Items.Add(fMessage.StringDisplay(0))
         cmbMusical.Items.Add(fMessage.StringDisplay(1))
-        If User.Language = 1 Then
+        If User.Language = enumLanguage.Japanese Then
             cmbDisplay.Items.Add(fMessage.StringDisplay(2))
             cmbMusical.Items.Add(fMessage.StringDisplay(2))
         End If
@@ -109,7 +109,7 @@ Public Class DlgOption
         chkStartform.Checked = (User.NoStartUp + 1) * -1
         chkReadOnly.Checked = User.ReadOnlySave
         If My.Application.Info.ProductName = "DeskTopHarmony2" Then
-            If User.Language = 1 Then
+            If User.Language = enumLanguage.Japanese Then
                 chkHowTo.Checked = (User.NoHowToDisplay + 1) * -1
                 chkHowTo.Visible = True
             End If

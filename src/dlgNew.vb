@@ -33,21 +33,21 @@ Public Class dlgNew
         Dim lngAreaCount As Integer = intBars * intTimeUpper * shtResolution
         Dim intBarsOld As Integer = Score.Bars
         Dim strDrop As String = ""
-        Dim shtView As Short
+        Dim shtMissingCount As Short
         Dim strTitle As String = txtTitle.Text.Trim
 
         If strTitle = "" Then
             strDrop = fMessage.StringDisplay(67)
-            shtView += 1
+            shtMissingCount += 1
         End If
         If txtCopyright.Text = "" Then
             If strDrop <> "" Then
                 strDrop += ","
             End If
             strDrop += fMessage.StringDisplay(65)
-            shtView += 1
+            shtMissingCount += 1
         End If
-        If shtView > 0 Then
+        If shtMissingCount > 0 Then
             MessageBox.Show(strDrop & fMessage.StringWord(465), fMessage.StringWord(301), MessageBoxButtons.OK)
             Exit Sub
         End If
@@ -189,7 +189,7 @@ Public Class dlgNew
         End With
 
         If Me.Tag = "New" Then '新規作成の場合
-            With DirectCast(frmBase, frmBase)
+            With frmBase
                 fMain.picScore.Visible = False
                 .PrgBar.Visible = True
                 Score_Initialize(fChord.picChord, True)
@@ -219,7 +219,6 @@ Public Class dlgNew
                 Dim colNotesTmp As New Collection
                 Dim colSharpFlatTmp As New Collection
                 Dim colTiesTmp As New Collection
-                Dim shtChordPlus As Short = 0
                 For shtNote As Integer = 1 To colNotes.Count
                     Dim objNote As clsNotes = colNotes(shtNote)
                     If objNote(shtNote) > Score.AreaCount Then
@@ -228,7 +227,6 @@ Public Class dlgNew
                     End If
                     colNotesTmp.Add(colNotes(shtNote))
                 Next
-                shtChordPlus = 0
                 For shtNote As Integer = 1 To colSharpFlat.Count
                     Dim objSharpFlat As SharpFlat = colSharpFlat(shtNote)
                     If objSharpFlat.Area > Score.AreaCount Then
@@ -238,7 +236,6 @@ Public Class dlgNew
                     End If
                     colSharpFlatTmp.Add(colSharpFlat(shtNote))
                 Next
-                shtChordPlus = 0
                 For shtNote As Integer = 1 To colTies.Count
                     Dim objTie As Ties = colTies(shtNote)
                     ' A tie ending past the new end is disabled, and the first note carrying its
@@ -261,19 +258,19 @@ Public Class dlgNew
                 ' Score_Initialize redraws the empty score. The items collected above are then
                 ' added back and drawn at locations computed for the new bar layout.
                 fMain.picScore.Visible = False
-                DirectCast(frmBase, frmBase).PrgBar.Visible = True
+                frmBase.PrgBar.Visible = True
                 Score_Initialize(fMain.picScore, True)
                 For shtNote As Integer = 1 To colNotesTmp.Count
-                    Dim objType As New clsNotes(shtNote)
-                    objType = colNotesTmp(shtNote)
-                    colNotes.Add(objType)
-                    With objType
-                        Dim sngLocationX As Single = NotesAreaX(objType(shtNote)) + .Slide(shtNote)
-                        Dim sngLocationY As Single = NotesAreaY(objType(shtNote), CInt(.Position(shtNote)))
+                    Dim objNote As New clsNotes(shtNote)
+                    objNote = colNotesTmp(shtNote)
+                    colNotes.Add(objNote)
+                    With objNote
+                        Dim sngLocationX As Single = NotesAreaX(objNote(shtNote)) + .Slide(shtNote)
+                        Dim sngLocationY As Single = NotesAreaY(objNote(shtNote), CInt(.Position(shtNote)))
                         .LocationX(shtNote) = sngLocationX
                         .LocationY(shtNote) = sngLocationY
                         ' Disabled notes stay in colNotes but are not painted.
-                        If .Enabled(shtNote) And objType(shtNote) <= Score.AreaCount Then
+                        If .Enabled(shtNote) And objNote(shtNote) <= Score.AreaCount Then
                             Note.Note_PaintFlag(.NotesName(shtNote), sngLocationX, sngLocationY, fMain.picScore, Brushes.Black)
                             Note.Note_Paste(shtNote)
                         End If
@@ -305,7 +302,7 @@ Public Class dlgNew
                     End If
                 Next
 
-                DirectCast(frmBase, frmBase).PrgBar.Visible = False
+                frmBase.PrgBar.Visible = False
                 fMain.picScore.Visible = True
             End If
             ChordTreeView()
@@ -353,7 +350,7 @@ Public Class dlgNew
         User.Copyright = txtCopyright.Text
         User.TextID = txtID.Text
 
-        With DirectCast(frmBase, frmBase)
+        With frmBase
             .FixToolStripButton.Checked = False
             .FixToolStripButton.Text = "Auto"
             .FixedLengthFToolStripMenuItem.Checked = False
@@ -381,8 +378,6 @@ Public Class dlgNew
             .Display(Score.FileName, Score.FilePath, Score.Parent)
         End With
 
-        Dim FileNo As Integer
-        FileNo = FreeFile()
         Dim StreamW As System.IO.StreamWriter
         Dim InitFile As String
         InitFile = Application.UserAppDataPath & "\" & "InitNew.txt"
@@ -450,13 +445,13 @@ Public Class dlgNew
             .lblFilePath.Text = Score.FilePath
         End With
 
-        DirectCast(frmBase, frmBase).EditNewToolStripButtons(True) '###[1.2.2]
-        DirectCast(frmBase, frmBase).lblMessage.Text = fMessage.StringWord(468)
+        frmBase.EditNewToolStripButtons(True) '###[1.2.2]
+        frmBase.lblMessage.Text = fMessage.StringWord(468)
         DirectCast(frmBase, frmBase).lblLicenseMes.Text = ""
         DirectCast(frmBase, frmBase).lblAddLicense.Visible = False
         IsLicense = True
         ' Bass gives (-1 + 1) × 3 + 1 = 1 and soprano gives (0 + 1) × 3 + 1 = 4.
-        DirectCast(frmBase, frmBase).Voice_Select((CInt(rbtExeBass.Checked) + 1) * 3 + 1)
+        frmBase.Voice_Select((CInt(rbtExeBass.Checked) + 1) * 3 + 1)
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
         Me.Cursor = Windows.Forms.Cursors.Default
@@ -1002,7 +997,7 @@ Public Class dlgNew
         ' writes both collections.
         colTreeViewCheck(0) = New Collection '和音の選択状態
         colTreeViewCheck(1) = New Collection
-        If User.Language = 0 Then Cancel_Button.Text = "Cancel"
+        If User.Language = enumLanguage.English Then Cancel_Button.Text = "Cancel"
 
         With fMessage
             grpTitle.Text = .StringDisplay(67)
@@ -1170,12 +1165,9 @@ Public Class dlgNew
             colTreeViewCheck(0).Clear()
             colTreeViewCheck(1).Clear()
 
-            Dim FileNo As Integer
-            FileNo = FreeFile()
             Dim StreamR As System.IO.StreamReader
             Dim InitFile As String
             InitFile = Application.UserAppDataPath & "\" & "InitNew.txt"
-            Dim strText As String
             Dim bolIsMinor As Boolean
 
             ' InitNew.txt exists only after OK_Button_Click has run once. Without it, the defaults
@@ -1201,8 +1193,7 @@ Public Class dlgNew
                         cmbTonality.SelectedIndex = CInt(.ReadLine)
 
                         chkExercises.Checked = CBool(.ReadLine) '###[1.2.2]
-                        strText = .ReadLine
-                        If CBool(strText) Then
+                        If CBool(.ReadLine) Then
                             rbtExeBass.Checked = True
                         Else
                             rbtExeSop.Checked = True
@@ -1549,14 +1540,14 @@ Public Class dlgNew
             Score.CorrectionLevel = Convert.ToInt16(nudCorrection.Value)
         End If
 
-        With DirectCast(frmBase, frmBase).FreezeToolStripBtn
+        With frmBase.FreezeToolStripBtn
             .Image = My.Resources.btnUnFreeze1
             .ToolTipText = fMessage.StringWord(113)
             .Tag = "unFreeze"
             .Checked = True
         End With
 
-        DirectCast(frmBase, frmBase).EditNewToolStripButtons(True)
+        frmBase.EditNewToolStripButtons(True)
 
         ' Stored as typed, without the "User_" prefix that OK_Button_Click adds.
         Score.ID = txtID.Text
@@ -1564,8 +1555,6 @@ Public Class dlgNew
         Score.Title = txtTitle.Text
         Score.Copyright = txtCopyright.Text
 
-        Dim FileNo As Integer
-        FileNo = FreeFile()
         Dim StreamW As System.IO.StreamWriter
         Dim InitFile As String
         InitFile = Application.CommonAppDataPath & "\" & "OldFileChange.txt"

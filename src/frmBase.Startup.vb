@@ -22,9 +22,9 @@ Partial Public Class frmBase
                     FileOpen(fnum, FileUsercfg, OpenMode.Binary, OpenAccess.Read)
                     FileGet(fnum, User) 'Get the structure from the file
                     FileClose(fnum)
-                    User.Language = 0
+                    User.Language = enumLanguage.English
                     'for Comp Ver1.0.0.8
-                    If User.Language = 0 Then
+                    If User.Language = enumLanguage.English Then
                         User.LanguageDisplay = 0
                         If User.LanguageMusical = 2 Then User.LanguageMusical = 1
                     Else
@@ -33,7 +33,7 @@ Partial Public Class frmBase
                 Else
                     ' These defaults apply only when no saved preference file exists. Each voice
                     ' has a low (L) and high (H) limit.
-                    User.Language = 0
+                    User.Language = enumLanguage.English
                     User.LanguageDisplay = User.Language
                     User.RangeAltH = 74
                     User.RangeAltL = 55
@@ -69,7 +69,7 @@ Partial Public Class frmBase
             ReDim Score.IsMinor(0)
             Score.IsMinor(0) = False
             'Initialize the splash screen 
-            If User.Language = 0 Then
+            If User.Language = enumLanguage.English Then
                 SplashScreen1.Init("Starting")
             Else
                 SplashScreen1.Init("起動中")
@@ -284,7 +284,7 @@ Partial Public Class frmBase
             ' The product name picks the documents folder, help file, server subfolder and which
             ' toolbar buttons show.
             If My.Application.Info.ProductName = "DeskTopHarmony2" Then
-                If Not User.NoHowToDisplay And User.Language = 1 Then
+                If Not User.NoHowToDisplay And User.Language = enumLanguage.Japanese Then
                     HowToToolStripButton.Visible = True
                     HowToToolStripSeparator.Visible = True
                 End If

@@ -37,7 +37,7 @@ Public Class frmStart
         ' shows only in Japanese, so in English this box sets both. SaveConfig writes them to
         ' User2.cfg on exit, and they take effect at the next start.
         User.NoStartUp = chkNoStart.Checked
-        If User.Language = 0 Then
+        If User.Language = enumLanguage.English Then
             User.NoHowToDisplay = chkNoStart.Checked
         End If
     End Sub
