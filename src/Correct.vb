@@ -655,10 +655,10 @@ Public Class Correct
         Dim AreaCount As Integer
         Dim Value As Integer
         Dim Total As Integer
-        Dim ChordIndex1 As Integer
+        Dim LabelIndex1 As Integer
         Dim Bar1 As Integer
         Dim Beat1 As Integer
-        Dim ChordIndex2 As Integer
+        Dim LabelIndex2 As Integer
         Dim Bar2 As Integer
         Dim Beat2 As Integer
         Dim Temp1 As ChordLabel
@@ -736,11 +736,11 @@ Public Class Correct
                             Temp1 = colChordLabel(I)
                             With Temp1
                                 If .Area = colArea1(5) Then
-                                    ChordIndex1 = .Index
+                                    LabelIndex1 = .Index
                                     Bar1 = .Bar
                                     Beat1 = .Beat
                                 ElseIf .Area = colArea2(5) Then
-                                    ChordIndex2 = .Index
+                                    LabelIndex2 = .Index
                                     Bar2 = .Bar
                                     Beat2 = .Beat
                                 End If
@@ -752,16 +752,16 @@ Public Class Correct
                         ' second of a pair.
                         If colArea1(6) > 0 And colArea2(6) > 0 Then
                             Value = ChordSequence(colArea1(6), colArea2(6), Bar1, Bar2, Beat1, Beat2)
-                            If Value > 0 Then NewChordCorrect(ChordIndex1, ChordIndex2, colArea1(6), colArea2(6), colArea1(5), colArea2(5), Value)
+                            If Value > 0 Then NewChordCorrect(LabelIndex1, LabelIndex2, colArea1(6), colArea2(6), colArea1(5), colArea2(5), Value)
                         ElseIf colArea1(5) = 1 And colArea1(6) > 0 And colArea2(6) = 0 Then
-                            NewChordCorrect(ChordIndex2, ChordIndex2, colArea2(6), colArea2(6), colArea2(5), colArea2(5), 24)
+                            NewChordCorrect(LabelIndex2, LabelIndex2, colArea2(6), colArea2(6), colArea2(5), colArea2(5), 24)
                         ElseIf colArea1(5) = 1 And colArea1(6) = 0 And colArea2(6) > 0 Then
-                            NewChordCorrect(ChordIndex1, ChordIndex1, colArea1(6), colArea1(6), colArea1(5), colArea1(5), 24)
+                            NewChordCorrect(LabelIndex1, LabelIndex1, colArea1(6), colArea1(6), colArea1(5), colArea1(5), 24)
                         ElseIf colArea1(5) = 1 And colArea1(6) = 0 And colArea2(6) = 0 Then
-                            NewChordCorrect(ChordIndex1, ChordIndex1, colArea1(6), colArea1(6), colArea1(5), colArea1(5), 24)
-                            NewChordCorrect(ChordIndex2, ChordIndex2, colArea2(6), colArea2(6), colArea2(5), colArea2(5), 24)
+                            NewChordCorrect(LabelIndex1, LabelIndex1, colArea1(6), colArea1(6), colArea1(5), colArea1(5), 24)
+                            NewChordCorrect(LabelIndex2, LabelIndex2, colArea2(6), colArea2(6), colArea2(5), colArea2(5), 24)
                         ElseIf colArea2(6) = 0 Then
-                            NewChordCorrect(ChordIndex2, ChordIndex2, colArea2(6), colArea2(6), colArea2(5), colArea2(5), 24)
+                            NewChordCorrect(LabelIndex2, LabelIndex2, colArea2(6), colArea2(6), colArea2(5), colArea2(5), 24)
                         End If
                     Else
                         Exit For
@@ -806,8 +806,8 @@ Public Class Correct
     ''' removed, before new ones are added.
     ''' </summary>
     Public Sub Correct_Area(ByVal Area As Integer)
-        Dim Area1 As Integer
-        Dim Area2 As Integer
+        Dim ChordIndex1 As Integer
+        Dim ChordIndex2 As Integer
         Dim PrevCheck(10) As Integer
         Dim IndexCheck(4, 10) As Integer
         Dim AreaStart As Integer, AreaEnd As Integer
@@ -819,11 +819,9 @@ Public Class Correct
         Dim CorrectItem As Correct
         Dim colArea1 As Collection
         Dim colArea2 As Collection
-        Dim ChordIndex1 As Integer, ChordIndex2 As Integer
+        Dim LabelIndex1 As Integer, LabelIndex2 As Integer
         Dim Bar1 As Integer, Bar2 As Integer
         Dim Beat1 As Integer, Beat2 As Integer
-        Dim Pitch As Integer
-        Dim Note As Integer
         'Check note pitches for 4-pitches notes in areas
         AreaStart = Area
         For I = 2 To 4
@@ -920,28 +918,26 @@ Public Class Correct
                     colArea1.Add(IndexCheck(I, J))
                     colArea2.Add(IndexCheck(I + 1, J))
                 Next J
-                ColorNum = Correct2Area(colArea1, colArea2)
-                ColorNum = Correct3Area(colArea1, colArea2)
-                Area1 = IndexCheck(I, 6)
-                Area2 = IndexCheck(I + 1, 6)
-                If Area1 > 0 And Area2 > 0 Then
+                Correct2Area(colArea1, colArea2)
+                Correct3Area(colArea1, colArea2)
+                ChordIndex1 = IndexCheck(I, 6)
+                ChordIndex2 = IndexCheck(I + 1, 6)
+                If ChordIndex1 > 0 And ChordIndex2 > 0 Then
                     For J = 1 To colChordLabel.Count
                         Temp = colChordLabel(J)
                         If Temp.Area = ClassArea1(I) Then
-                            ChordIndex1 = Temp.Index
+                            LabelIndex1 = Temp.Index
                             Bar1 = Temp.Bar
                             Beat1 = Temp.Beat
                         ElseIf Temp.Area = ClassArea2(I) Then
-                            ChordIndex2 = Temp.Index
+                            LabelIndex2 = Temp.Index
                             Bar2 = Temp.Bar
                             Beat2 = Temp.Beat
                         End If
                     Next J
-                    ColorNum = ChordSequence(Area1, Area2, Bar1, Bar2, Beat1, Beat2)
-                    If ColorNum > 0 Then NewChordCorrect(ChordIndex1, ChordIndex2, Area1, Area2, ClassArea1(I), ClassArea2(I), ColorNum)
+                    ColorNum = ChordSequence(ChordIndex1, ChordIndex2, Bar1, Bar2, Beat1, Beat2)
+                    If ColorNum > 0 Then NewChordCorrect(LabelIndex1, LabelIndex2, ChordIndex1, ChordIndex2, ClassArea1(I), ClassArea2(I), ColorNum)
                 End If
-                If Pitch = 0 Then Pitch = IndexCheck(I, 0)
-                Note = IndexCheck(I + 1, 0)
             End If
         Next I
         ' Single-area faults at the edited area are disabled before Correct1Area records them
@@ -958,7 +954,7 @@ Public Class Correct
             colArea1.Add(IndexCheck(1, J))
             colArea2.Add(IndexCheck(2, J))
         Next J
-        ColorNum = Correct1Area(colArea1, colArea2)
+        Correct1Area(colArea1, colArea2)
         fMessage.ReMake_Message()
     End Sub
     ''' <summary>
@@ -968,7 +964,6 @@ Public Class Correct
     ''' </summary>
     Private Function Correct2Area(ByVal colArea1 As Microsoft.VisualBasic.Collection, _
     ByVal colArea2 As Microsoft.VisualBasic.Collection) As Short
-        Dim ColorNum(4) As Short
         Dim N1() As Integer, N2() As Integer, I1() As Integer, I2() As Integer
         Dim I As Integer
         ReDim N1(4)
@@ -984,7 +979,7 @@ Public Class Correct
         ParallelSequence(colArea1(5), colArea2(5), colArea1(6), colArea2(6), N1, N2, I1, I2)
         ParallelArrived(colArea1(5), colArea2(5), colArea1(6), colArea2(6), N1, N2, I1, I2)
         For I = 1 To 4
-            ColorNum(I) = forbidden_Interval(colArea1(I), colArea2(I), _
+            forbidden_Interval(colArea1(I), colArea2(I), _
             I, colArea1(5), colArea2(5), colArea1(6), colArea2(6), colArea1(I + 6), colArea2(I + 6), False)
         Next I
         Limited79(colArea1(5), colArea2(5), colArea1(6), colArea2(6), N1, N2, I1, I2)
@@ -1162,7 +1157,6 @@ Public Class Correct
         Dim Chord1 As Chord, Chord2 As Chord
         Dim bGr1 As Short, bGr2 As Short
         Dim Inv2 As Short
-        Dim T1In1Voice As Short
         Dim Tonality As Short = Score.Tonality(Area1) * 7 + Score.IsMinor(Area1) * 3
         Dim Temp2 As Short
         Dim CorrectNum As Short
@@ -1175,7 +1169,6 @@ Public Class Correct
             With Chord2
                 bGr2 = .Group
                 Inv2 = .Invert
-                T1In1Voice = .ChordPos(1)
                 If .Tensions = 9 Then
                     Select Case Inv2
                         Case 0
@@ -1505,33 +1498,33 @@ Public Class Correct
     ''' An area labeled as a half cadence must carry chord 4, shifted by IsMinor * 1000.
     ''' </summary>
     Private Function HalfCadence(ByVal ChordIndex As Integer, ByVal Area As Integer) As Short
-        Dim Chord As ChordLabel
-        Chord = colChordLabel(Area)
-        If Chord.HalfCadence Then
+        Dim AreaLabel As ChordLabel
+        AreaLabel = colChordLabel(Area)
+        If AreaLabel.HalfCadence Then
             If ChordIndex <> 4 - 1000 * Score.IsMinor(Area) Then
-                NewChordCorrect(Chord.Index, Chord.Index, ChordIndex, ChordIndex, Area, Area, 114)
+                NewChordCorrect(AreaLabel.Index, AreaLabel.Index, ChordIndex, ChordIndex, Area, Area, 114)
             End If
         End If
     End Function
     ''' <summary>
-    ''' Resolution rules for seventh and ninth chords. Pitch1 holds the key offset of Area2, not a
-    ''' pitch, and it is applied to both areas.
+    ''' Resolution rules for seventh and ninth chords. Tonality holds the key offset of Area2, and
+    ''' it is applied to both areas.
     ''' </summary>
     Private Function Limited79(ByVal Area1 As Integer, ByVal Area2 As Integer, _
     ByVal ChordIndex1 As Integer, ByVal ChordIndex2 As Integer, ByVal cN() As Integer, ByVal nN() As Integer, _
     ByVal Index1() As Integer, ByVal Index2() As Integer) As Short
-        Dim Pitch1 As Short, Pitch2 As Short, Pitch3 As Short, Pitch4 As Short
+        Dim Tonality As Short, Pitch2 As Short, Pitch3 As Short, Pitch4 As Short
         Dim Pitch5 As Short, Pitch6 As Short
         Dim Ch1 As Chord, Ch2 As Chord
         Dim Pitch() As Short
         Dim Voice1 As Short, Voice2 As Short, Voice3 As Short
         Dim IsCheck2 As Boolean, IsCheck3 As Boolean
-        Dim Interval As Integer
+        Dim Voice As Integer
         Dim Tension As Short
         Dim Group As String
         Dim Pos As Integer
         If ChordIndex1 > 0 And ChordIndex2 > 0 Then
-            Pitch1 = (Score.Tonality(Area2) * 7 + Score.IsMinor(Area2) * 3)
+            Tonality = (Score.Tonality(Area2) * 7 + Score.IsMinor(Area2) * 3)
             Ch1 = colChords(CStr(ChordIndex1))
             Ch2 = colChords(CStr(ChordIndex2))
             ReDim Pitch(3)
@@ -1552,17 +1545,17 @@ Public Class Correct
                 End Select
                 Pitch2 = Ch1.ChordPos(2)
                 Pitch3 = Ch1.ChordPos(1)
-                For Interval = 1 To 4
-                    Pos = (cN(Interval) + 60 - Pitch1) Mod 12
+                For Voice = 1 To 4
+                    Pos = (cN(Voice) + 60 - Tonality) Mod 12
                     If Pos = Pitch2 Then
-                        Voice3 = Interval
+                        Voice3 = Voice
                     ElseIf Pos = Pitch6 Then
-                        Pitch(Tension) = Interval
+                        Pitch(Tension) = Voice
                         Tension = Tension + 1
                     ElseIf Pos = Pitch5 Then
-                        Voice2 = Interval
+                        Voice2 = Voice
                     ElseIf Pos = Pitch3 Then
-                        Voice1 = Interval
+                        Voice1 = Voice
                     End If
                 Next
                 ' A doubled Pitch6 tone gives 13. The exception is second inversion without
@@ -1626,16 +1619,16 @@ Public Class Correct
             ' voice is recorded.
             If Ch2.Tensions = 7 And (Ch2.Group = 2 Or Ch2.Group = 4) Then
                 If Ch2.Invert = 3 Then Pitch4 = Ch2.ChordPos(0) Else Pitch4 = Ch2.ChordPos(7)
-                For Interval = 1 To 4
-                    If (nN(Interval) + 60 - Pitch1) Mod 12 = Pitch4 Then
-                        If Not (nN(Interval) = cN(Interval)) Then
-                            If Not ((System.Math.Abs(nN(Interval) - cN(Interval))) Mod 12 = 0 And (Interval = 1 Or Interval = 4)) Then
-                                NewClassCorrect(Index1(Interval), Index2(Interval), 0, 0, Interval, Interval, Area1, Area2, Area1, Area2, 19)
+                For Voice = 1 To 4
+                    If (nN(Voice) + 60 - Tonality) Mod 12 = Pitch4 Then
+                        If Not (nN(Voice) = cN(Voice)) Then
+                            If Not ((System.Math.Abs(nN(Voice) - cN(Voice))) Mod 12 = 0 And (Voice = 1 Or Voice = 4)) Then
+                                NewClassCorrect(Index1(Voice), Index2(Voice), 0, 0, Voice, Voice, Area1, Area2, Area1, Area2, 19)
                                 Exit For
                             End If
                         End If
                     End If
-                Next Interval
+                Next Voice
             End If
             If Ch2.Tensions = 9 Then
                 Pitch2 = Ch2.ChordPos(2)
@@ -1643,21 +1636,21 @@ Public Class Correct
                 Pos = Ch2.Invert
                 If Pos = 1 Then Pitch5 = Ch2.ChordPos(0) Else Pitch5 = Ch2.ChordPos(3)
                 Voice3 = 0
-                For Interval = 1 To 4
-                    Pos = (nN(Interval) + 60 - Pitch1) Mod 12
+                For Voice = 1 To 4
+                    Pos = (nN(Voice) + 60 - Tonality) Mod 12
                     If Pos = Pitch2 Then
                         ' Two voices on position 2 of a ninth chord record 14 and end the
                         ' function, skipping rules 15 and 16.
                         If Voice3 > 0 Then
-                            NewClassCorrect(Index2(Voice3), 0, Index2(Interval), 0, Voice3, Interval, Area1, Area2, Area1, Area2, 14)
+                            NewClassCorrect(Index2(Voice3), 0, Index2(Voice), 0, Voice3, Voice, Area1, Area2, Area1, Area2, 14)
                             Exit Function
                         Else
-                            Voice3 = Interval
+                            Voice3 = Voice
                         End If
                     ElseIf Pos = Pitch3 Then
-                        Voice1 = Interval
+                        Voice1 = Voice
                     ElseIf Pos = Pitch5 Then
-                        Voice2 = Interval
+                        Voice2 = Voice
                     End If
                 Next
                 ' Position 2 must lie at least 14 semitones, plus Minor and IsMinor, above
@@ -1840,7 +1833,7 @@ Public Class Correct
     ByVal Index1() As Integer, ByVal Index2() As Integer) As Short
         Dim Tonality1 As Short = Score.Tonality(Area1) * 7 + Score.IsMinor(Area1) * 3
         Dim Tonality2 As Short = Score.Tonality(Area2) * 7 + Score.IsMinor(Area2) * 3
-        Dim I As Integer, Interval As Short, Count As Short
+        Dim I As Integer, Count As Short
         Dim C(2) As Integer
         If Tonality1 = Tonality2 Then
             If ChordIndex1 > 0 And ChordIndex2 > 0 Then
@@ -1852,7 +1845,6 @@ Public Class Correct
                             C(Count) = I
                             Count = Count + 1
                         End If
-                        Interval = Interval + 1
                     Next I
                     If Count > 0 Then
                         NewClassCorrect(Index1(C(0)), Index2(C(0)), Index1(C(1)), Index2(C(1)), C(0), C(1), Area1, Area2, Area1, Area2, 38)

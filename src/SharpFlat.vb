@@ -168,7 +168,6 @@ Public Class SharpFlat
 
         Dim intInterval As Short        'interval relative to root note
         Dim newInterval As Short        'new interval, relative to root note
-        Dim Layer As Integer            'linked note to this index
         Dim strName As String           'the note to be returned
         Dim newSharpFlat As SharpFlat
         Dim shInterval As Short
@@ -177,7 +176,6 @@ Public Class SharpFlat
         ' Difference of the two pitch lookups for this staff position. For example, 61 from the
         ' False lookup and 60 from the True lookup gives 1.
         intInterval = GetPitchNumber(shRoot, False, Area) - GetPitchNumber(shRoot, True, Area) 'get interval
-        Layer = cNote.LinkItem(Index)                 'get linked note
         strName = ""
 
         ' How far this note already sits from the False lookup pitch. For example, pitch 62
@@ -558,9 +556,7 @@ Public Class SharpFlat
         Dim ICount As Integer
         Dim ICount2 As Integer
         Dim ySharpFlat As SharpFlat
-        Dim nSharpFlat As SharpFlat
         'layers
-        Dim newX As Integer
         Dim newNote As clsNotes
 
         X = cNote.LocationX(Index)
@@ -595,7 +591,6 @@ Public Class SharpFlat
                 ' 10 units right. Slide grows by the same 10 to record the shift.
                 If yLayer > 0 Then
                     If cNote.Voice(Index) < cNote.Voice(yLayer) Then
-                        newX = cNote.LocationX(yLayer)
                         X = X + 10
                         Note.Move(Index, X, Y, Brushes.Black)
                         cNote.Slide(Index) = cNote.Slide(Index) + 10
@@ -623,10 +618,8 @@ Public Class SharpFlat
                         If .Enabled And .Visible Then
                             If .LocationX = X Then
                                 If Math.Abs(.LocationY - Y) < 16 Then
-                                    ' nSharpFlat is the same object as newSharpFlat, so this
-                                    ' shifts the new sign 6 units left.
-                                    nSharpFlat = newSharpFlat
-                                    nSharpFlat.LocationX = nSharpFlat.LocationX - 6
+                                    ' This shifts the new sign 6 units left.
+                                    newSharpFlat.LocationX = newSharpFlat.LocationX - 6
                                     ' Records the stacking on the older sign, so HalfDisable can
                                     ' redraw it when this sign goes.
                                     .Layer = newSharpFlat.Index
@@ -640,8 +633,8 @@ Public Class SharpFlat
                 .Draw(Name, Color, Parent, .LocationX, .LocationY)
                 .Visible = True
                 cNote.LinkItem(Index) = MaxSharpFlatIndex
-                ' CShort fails with OverflowException if the sum leaves the Short range.
-                cNote.PitchNumber(Index) = CShort(cNote.PitchNumber(Index) + UpDown)            'puts right pitch number for linked note
+                ' The Short sum fails with OverflowException if it leaves the Short range.
+                cNote.PitchNumber(Index) = cNote.PitchNumber(Index) + UpDown            'puts right pitch number for linked note
             End With
             ' Integer lookups on a Collection are by position, while the key here is CStr(index).
             ' Signs are disabled rather than removed, so positions stay in step with Index.
@@ -668,9 +661,8 @@ Public Class SharpFlat
             Next
         Else
             'DELETE double flat/sharp
-            Dim shDelete As Integer = cNote.LinkItem(Index)
-            cSharpFlat.Delete(shDelete, Parent)
-            cNote.PitchNumber(Index) = CShort(cNote.PitchNumber(Index) + UpDown)
+            cSharpFlat.Delete(cNote.LinkItem(Index), Parent)
+            cNote.PitchNumber(Index) = cNote.PitchNumber(Index) + UpDown
         End If
 
         ' Marks the score as edited before the main form corrects the note.
