@@ -5,7 +5,7 @@ Public Class frmDownload
 
     Dim ePathName As String    ' 演習問題問題一覧リストファイルのパス名
     Dim fName As String
-    Dim q As Integer
+    Dim lineCount As Integer
     Dim colLine As New Collection
     Dim colTitle As New Collection
     Dim IsComplete As Boolean   ' 正常に終了の場合True
@@ -55,10 +55,10 @@ Public Class frmDownload
                     colLine.Add(f.ReadLine)
                 End While
                 f.Close()
-                q = colLine.Count
+                lineCount = colLine.Count
                 ' Maximum is the line count so that ReportProgress(i) can be used directly as the
                 ' bar value.
-                ProBar.Maximum = q
+                ProBar.Maximum = lineCount
                 BackgroundWorker1.RunWorkerAsync()
             End If
         Catch ex As Exception
@@ -132,8 +132,8 @@ Public Class frmDownload
     Private Sub BackgroundWorker1_ProgressChanged(ByVal sender As System.Object, ByVal e As System.ComponentModel.ProgressChangedEventArgs) Handles BackgroundWorker1.ProgressChanged
         ProBar.Value = e.ProgressPercentage()
         ' colLine is a 1-based Collection, so progress value i names the file that has just been
-        ' fetched. The value is a count, not a percent; it stays within 1..q because
-        ' ProBar.Maximum is q.
+        ' fetched. The value is a count, not a percent; it stays within 1..lineCount because
+        ' ProBar.Maximum is lineCount.
         lblPro.Text = colLine(e.ProgressPercentage) & fMessage.StringWord(426)
     End Sub
 

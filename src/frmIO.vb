@@ -507,17 +507,17 @@ Public Class frmIO
                         Dim anFile As FileInfo = New FileInfo(Check)
                         Dim anName = anFile.Name
                         If anName.Substring(0, anName.Length - 9) & ".hmn" = Score.FileName Then
-                            Dim i As String = anName.Substring(anName.Length - 8, 4)
-                            If IsNumeric(i) Then
-                                Dim num As Integer = CType(i, Integer)
+                            Dim Digits As String = anName.Substring(anName.Length - 8, 4)
+                            If IsNumeric(Digits) Then
+                                Dim num As Integer = CType(Digits, Integer)
                                 If num > LastNum Then
                                     LastNum = num
                                 End If
                             End If
                         ElseIf anName.Substring(0, anName.Length - 7) & ".hmn" = Score.FileName Then
-                            Dim i As String = anName.Substring(anName.Length - 6, 2)
-                            If IsNumeric(i) Then
-                                Dim num As Integer = CType(i, Integer)
+                            Dim Digits As String = anName.Substring(anName.Length - 6, 2)
+                            If IsNumeric(Digits) Then
+                                Dim num As Integer = CType(Digits, Integer)
                                 If num > LastNum Then
                                     LastNum = num
                                 End If
@@ -540,14 +540,14 @@ Public Class frmIO
                     frmBase.lblTitle.Text = tmpFile.Name & "*"
                 End If
                 Dim msgAnswer As Integer = cCorrect.Correct_All(True)
-                Dim Bars As Integer = Score.AreaCount
+                Dim AreaTotal As Integer = Score.AreaCount
                 Dim CountAll As Integer = 0
-                For i As Integer = 1 To Bars
+                For i As Integer = 1 To AreaTotal
                     CountAll += CurrentArea(i, "PitchNoteCount")
                 Next i
-                If CountAll = Bars Then
+                If CountAll = AreaTotal Then
                     Score.Answer = 0
-                ElseIf CountAll = Bars * 4 Then
+                ElseIf CountAll = AreaTotal * 4 Then
                     Score.Answer = 2
                 Else
                     Score.Answer = 1
@@ -604,16 +604,16 @@ Public Class frmIO
             End If
 
             FileGet(FileNo, Score)
-            Dim maxChordCount As Integer
-            FileGet(FileNo, maxChordCount)
-            For i = 1 To maxChordCount
+            Dim ItemCount As Integer
+            FileGet(FileNo, ItemCount)
+            For i = 1 To ItemCount
                 FileGet(FileNo, cLabelPropaty)
                 colChordLabelTemp.Add(cLabelPropaty, CStr(i))
             Next
             colChords.Clear()
             colChordsPlus.Clear()
-            FileGet(FileNo, maxChordCount)
-            For i = 1 To maxChordCount
+            FileGet(FileNo, ItemCount)
+            For i = 1 To ItemCount
                 FileGet(FileNo, cPropaty)
                 cChord.Load(cPropaty.Index)
             Next
@@ -625,18 +625,18 @@ Public Class frmIO
             colChordLabelTemp.Clear()
             Score.FilePath = FileName
 
-            FileGet(FileNo, maxChordCount)
-            For i = 1 To maxChordCount
+            FileGet(FileNo, ItemCount)
+            For i = 1 To ItemCount
                 FileGet(FileNo, nProp)
                 Call NotePropatyGet(nProp)
             Next
-            FileGet(FileNo, maxChordCount)
-            For i = 1 To maxChordCount
+            FileGet(FileNo, ItemCount)
+            For i = 1 To ItemCount
                 FileGet(FileNo, sfPropaty)
                 Call SharpFlatPropatyGet(sfPropaty)
             Next
-            FileGet(FileNo, maxChordCount)
-            For i = 1 To maxChordCount
+            FileGet(FileNo, ItemCount)
+            For i = 1 To ItemCount
                 FileGet(FileNo, TiePropaty)
                 Call GetTiePropaty(TiePropaty, i)
             Next
@@ -979,8 +979,8 @@ Public Class frmIO
             .LinkOther(Index) = n.nLinkOther
             .LinkValue(Index) = n.nLinkValue
             .Position(Index) = n.nPosition
-            .LocationX(Index) = CType(NotesAreaX(.Area(Index)) + .Slide(Index), Single)
-            .LocationY(Index) = CType(NotesAreaY(.Area(Index), .Position(Index)), Single)
+            .LocationX(Index) = NotesAreaX(.Area(Index)) + .Slide(Index)
+            .LocationY(Index) = NotesAreaY(.Area(Index), .Position(Index))
 
             .Locked(Index) = n.nLocked
             .NotesName(Index) = n.nNotesName
@@ -1203,17 +1203,17 @@ Public Class frmIO
                                             curFolder, FileIO.SearchOption.SearchTopLevelOnly, "*.hmn")
                 Dim curAnser As FileInfo = New FileInfo(answerstr)
                 Dim AnName As String = curAnser.Name
-                Dim PName As Short = 0
+                Dim SuffixLength As Short = 0
                 If IsNumeric(AnName.Substring(AnName.Length - 8, 4)) Then
                     If AnName.Substring(0, AnName.Length - 9) & ".hmn" = curFile.Name Then
-                        PName = 9
+                        SuffixLength = 9
                     End If
                 ElseIf IsNumeric(AnName.Substring(AnName.Length - 6, 2)) Then
                     If AnName.Substring(0, AnName.Length - 7) & ".hmn" = curFile.Name Then
-                        PName = 7
+                        SuffixLength = 7
                     End If
                 End If
-                If curFile.Name = curAnser.Name.Substring(0, curAnser.Name.Length - PName) & ".hmn" Then
+                If curFile.Name = curAnser.Name.Substring(0, curAnser.Name.Length - SuffixLength) & ".hmn" Then
                     Dim RefAnswer As AnswerFile
                     With RefAnswer
                         .Parent = FileName
@@ -1269,7 +1269,7 @@ Public Class frmIO
                                 End If
                             Next
                             colAnswerG.Clear()
-                            For l As Integer = 1 To CType(curWorkCollection.Count, Integer)
+                            For l As Integer = 1 To curWorkCollection.Count
                                 colAnswerG.Add(curWorkCollection.Item(l))
                             Next
                         End If
@@ -1549,10 +1549,10 @@ Public Class frmIO
                 End If
             End If
             For i As Integer = 1 To colcmbAnswer.Count
-                Dim j As ComboBox = CType(colcmbAnswer(i), ComboBox)
-                If j.Tag <> cmb.Tag Then
-                    j.Text = ""
-                    j.SelectedIndex = -1
+                Dim OtherCmb As ComboBox = CType(colcmbAnswer(i), ComboBox)
+                If OtherCmb.Tag <> cmb.Tag Then
+                    OtherCmb.Text = ""
+                    OtherCmb.SelectedIndex = -1
                 End If
             Next
         End If
@@ -1665,7 +1665,7 @@ Find:
                             Case 10 To 12
                                 cChord.ChordIndex = chordIndex + 11
                         End Select
-                        CType(cChord, Label).Text = fMessage.ChordName(cChord.ChordIndex)
+                        cChord.Text = fMessage.ChordName(cChord.ChordIndex)
                         If LastChordLabel.Substring(0, 1) = "L" Then
                             cChord.Locked = True
                             cChord.Cursor = Windows.Forms.Cursors.Default
@@ -1699,7 +1699,6 @@ Find:
             Dim PasteList As New Collection
             Dim PasteIndex As Integer = 0
             For i As Integer = 1 To colNotes.Count
-                Dim cNote As clsNotes = CType(colNotes(i), clsNotes)
                 PasteIndex = 0
                 For Each pastNtoes As Object In PasteList
                     If pastNtoes = i Then
@@ -1819,66 +1818,66 @@ Find:
     Private Function GetOldNotes() As Boolean
         Select Case OldProp.LabelType
             Case 0
-                Dim ActArea As Integer
+                Dim NewNoteIndex As Integer
                 Dim CurText, CurHalf As String
                 Dim InsPan As PictureBox = fMain.picScore
 
                 MaxNotesIndex += 1
-                ActArea = MaxNotesIndex
-                Dim Notes As New clsNotes(ActArea)
+                NewNoteIndex = MaxNotesIndex
+                Dim Notes As New clsNotes(NewNoteIndex)
                 CurText = OldProp.Tag
 
-                Call colNotes.Add(Notes, CStr(ActArea))
+                Call colNotes.Add(Notes, CStr(NewNoteIndex))
                 cNote = Notes
                 With Notes
-                    .Area(ActArea) = OldProp.AbsTime  '絶対時間ここにもある
-                    .Bar(ActArea) = (.Area(ActArea) - 1) \ OldScore.TimeChild + 1 '内部はすべて小節（小節数-１）×拍子の分子プラス　.BarTo(0 To 59) 
-                    .AreaForBar(ActArea) = CType(((.Area(ActArea) - 1) Mod OldScore.TimeChild) + 1, Short)  '小節内の拍（小節数-１)　.AreaTo(0 To 59) 
-                    .Beat(ActArea) = .AreaForBar(ActArea)
-                    .Enabled(ActArea) = OldProp.Visible
-                    .LinkItem(ActArea) = OldProp.LinkItem
-                    .NotesName(ActArea) = OldProp.Caption
-                    .Tag(ActArea) = OldProp.Caption
-                    .Voice(ActArea) = 0
-                    .Visible(ActArea) = True
-                    .PitchNumber(ActArea) = OldProp.StdNoteNum
+                    .Area(NewNoteIndex) = OldProp.AbsTime  '絶対時間ここにもある
+                    .Bar(NewNoteIndex) = (.Area(NewNoteIndex) - 1) \ OldScore.TimeChild + 1 '内部はすべて小節（小節数-１）×拍子の分子プラス　.BarTo(0 To 59) 
+                    .AreaForBar(NewNoteIndex) = CType(((.Area(NewNoteIndex) - 1) Mod OldScore.TimeChild) + 1, Short)  '小節内の拍（小節数-１)　.AreaTo(0 To 59) 
+                    .Beat(NewNoteIndex) = .AreaForBar(NewNoteIndex)
+                    .Enabled(NewNoteIndex) = OldProp.Visible
+                    .LinkItem(NewNoteIndex) = OldProp.LinkItem
+                    .NotesName(NewNoteIndex) = OldProp.Caption
+                    .Tag(NewNoteIndex) = OldProp.Caption
+                    .Voice(NewNoteIndex) = 0
+                    .Visible(NewNoteIndex) = True
+                    .PitchNumber(NewNoteIndex) = OldProp.StdNoteNum
                     If OldProp.AbsNoteNum > 16 Then
-                        .Position(ActArea) = OldProp.AbsNoteNum + 19
+                        .Position(NewNoteIndex) = OldProp.AbsNoteNum + 19
                     Else
-                        .Position(ActArea) = OldProp.AbsNoteNum + 10
+                        .Position(NewNoteIndex) = OldProp.AbsNoteNum + 10
                     End If
-                    .LocationX(ActArea) = NotesAreaX(.Area(ActArea))
-                    .LocationY(ActArea) = NotesAreaY(.Area(ActArea), .Position(ActArea))
+                    .LocationX(NewNoteIndex) = NotesAreaX(.Area(NewNoteIndex))
+                    .LocationY(NewNoteIndex) = NotesAreaY(.Area(NewNoteIndex), .Position(NewNoteIndex))
 
                     If CurText.Substring(0, 1) = "L" Then
-                        .Locked(ActArea) = True
+                        .Locked(NewNoteIndex) = True
                     Else
-                        .Locked(ActArea) = False
+                        .Locked(NewNoteIndex) = False
                     End If
-                    .Duration(ActArea) = GetNewDuration(CType(CurText.Substring(1), Single))
-                    CurHalf = HalfCheck(.PitchNumber(ActArea))  ''半音がついたのかの判断
+                    .Duration(NewNoteIndex) = GetNewDuration(CType(CurText.Substring(1), Single))
+                    CurHalf = HalfCheck(.PitchNumber(NewNoteIndex))  ''半音がついたのかの判断
                     If CurHalf <> "" Then
                         MaxSharpFlatIndex += 1
                         Dim newSharpFlat As New SharpFlat
-                        newSharpFlat.Area = .Area(ActArea)
-                        newSharpFlat.Bar = .Bar(ActArea)
+                        newSharpFlat.Area = .Area(NewNoteIndex)
+                        newSharpFlat.Bar = .Bar(NewNoteIndex)
                         newSharpFlat.Color = Brushes.Black
                         newSharpFlat.Enabled = True
                         newSharpFlat.Index = MaxSharpFlatIndex
-                        newSharpFlat.LinkNote = ActArea
-                        newSharpFlat.LocationX = .LocationX(ActArea)
-                        newSharpFlat.LocationY = .LocationY(ActArea)
+                        newSharpFlat.LinkNote = NewNoteIndex
+                        newSharpFlat.LocationX = .LocationX(NewNoteIndex)
+                        newSharpFlat.LocationY = .LocationY(NewNoteIndex)
                         newSharpFlat.Locked = False
                         newSharpFlat.Name = CurHalf 'Sharp or Flat
                         newSharpFlat.Parent = fMain.picScore
-                        newSharpFlat.Position = .Position(ActArea)
-                        newSharpFlat.Steps = .Steps(ActArea)
+                        newSharpFlat.Position = .Position(NewNoteIndex)
+                        newSharpFlat.Steps = .Steps(NewNoteIndex)
                         newSharpFlat.Visible = True
 
-                        cSharpFlat.Draw(CurHalf, Brushes.Black, fMain.picScore, .LocationX(ActArea), .LocationY(ActArea))
+                        cSharpFlat.Draw(CurHalf, Brushes.Black, fMain.picScore, .LocationX(NewNoteIndex), .LocationY(NewNoteIndex))
                         colSharpFlat.Add(newSharpFlat, CStr(MaxSharpFlatIndex))
 
-                        .LinkItem(ActArea) = MaxSharpFlatIndex '例外エラー場所不明
+                        .LinkItem(NewNoteIndex) = MaxSharpFlatIndex '例外エラー場所不明
                     End If
 
                 End With
@@ -1887,7 +1886,6 @@ Find:
         End Select
     End Function
     Private Function HalfCheck(ByVal PitchNumber As Short) As String
-        Dim AreaIndex As Integer = 0
         Dim HalfName As String = ""
         Dim AreaKey As Short = Score.Tonality(0) * 7 + CType(Score.IsMinor(0), Short) * 3
         Dim TempHalfName As String = ""
@@ -1933,13 +1931,13 @@ Find:
         Dim NaviX As New frmNavi
         NaviX.ShowDialog()
     End Sub
-    Private h As Short
+    Private blinkPhase As Short
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
         If colcmbAnswer.Count > 0 Then
-            h = (h + 1) Mod 2
+            blinkPhase = (blinkPhase + 1) Mod 2
             For i As Integer = 1 To colcmbAnswer.Count
                 Dim cmbAns As ComboBox = CType(colcmbAnswer(i), ComboBox)
-                If h Mod 2 = 0 Then
+                If blinkPhase Mod 2 = 0 Then
                     cmbAns.BackColor = Color.OldLace
                 Else
                     cmbAns.BackColor = cmbAnswerColor

@@ -93,14 +93,13 @@ Public Class frmNavi
         Dim vol As Short
         Dim flwPanel1 As FlowLayoutPanel
         Dim SelPanelPath As FlwPanelPath
-        Dim Panel1, Panel2, Pane121 As Panel
+        Dim Panel1, Panel2, TopPanel As Panel
         Dim title As String
 
         Try
             Dim temp As String = ""
             For i As Integer = 1 To 9
-                Dim j As Integer = i
-                Select Case j
+                Select Case i
                     Case 1
                         temp = "Vol." & i & fMessage.StringDisplay(54)
                     Case 2
@@ -273,17 +272,17 @@ Public Class frmNavi
                     ' These are the two digits after each "\", which are the "NN" of an "NN_Title"
                     ' folder name. There is room for four levels.
                     selCode(n) = CShort(sBuff.Substring(t + 1, 2))
-                    For Each Pane121 In colTopPanel
+                    For Each TopPanel In colTopPanel
                         ' Tags have the same layout as in Select_Item. The panel matched is the
                         ' one on the current tab, at level n + 1, whose folder name starts with
                         ' the saved two-digit code.
-                        Dim tg As String = Pane121.Tag.ToString.Substring(3)
-                        Dim tg2 As String = Pane121.Tag.ToString.Substring(0, 1)
+                        Dim tg As String = TopPanel.Tag.ToString.Substring(3)
+                        Dim tg2 As String = TopPanel.Tag.ToString.Substring(0, 1)
                         Dim work As String = My.Computer.FileSystem.GetName(tg)
-                        Dim no As Short = CShort(Pane121.Tag.ToString.Substring(1, 1))
+                        Dim no As Short = CShort(TopPanel.Tag.ToString.Substring(1, 1))
                         If tg2 = CStr(CurPages) And no = n + 1 And CShort(work.Substring(0, 2)) = selCode(n) Then
-                            Pane121.BackColor = CurColor
-                            Select_Item(Pane121)
+                            TopPanel.BackColor = CurColor
+                            Select_Item(TopPanel)
                             Exit For
                         End If
                     Next
@@ -311,7 +310,7 @@ Public Class frmNavi
         Dim volNo As Short = CShort(sender.Tag.ToString.Substring(0, 1))
         Dim linNo As Short = CShort(sender.Tag.ToString.Substring(2, 1))
         Dim FlwPanel As FlowLayoutPanel
-        Dim Pane121 As Panel
+        Dim TopPanel As Panel
         ' Every row below the clicked row is removed before a new row is built. This keeps the
         ' path keys in colflwPanel and colSelPanel unique, because a second Add with the same key
         ' fails.
@@ -353,21 +352,21 @@ Public Class frmNavi
         Else
             Me.lblLink.Visible = False
         End If
-        For Each Pane121 In colTopPanel
+        For Each TopPanel In colTopPanel
             ' Panels from removed rows stay in colTopPanel but have no Parent, so they are
             ' skipped.
-            If Not IsNothing(Pane121.Parent) Then
-                If Pane121.Tag = sender.Tag Then
+            If Not IsNothing(TopPanel.Parent) Then
+                If TopPanel.Tag = sender.Tag Then
                     If Me.lblMessage.Text = fMessage.StringWord(451) Then
-                        Pane121.BackColor = Color.LightGray
+                        TopPanel.BackColor = Color.LightGray
                     Else
-                        Pane121.BackColor = CurColor
+                        TopPanel.BackColor = CurColor
                     End If
-                ElseIf Pane121.Parent.Top = sender.Parent.Top Then
-                    Pane121.BackColor = DefColor
+                ElseIf TopPanel.Parent.Top = sender.Parent.Top Then
+                    TopPanel.BackColor = DefColor
                 End If
             End If
-        Next Pane121
+        Next TopPanel
 
         Dim selPnl As FlwPanelPath = colSelPanel.Item(sender.Parent.Tag)
         selPnl.Path = tg

@@ -12,8 +12,8 @@ Public Class frmPanel
         Dim chNote As String = cNote.NotesName(CurIndex)
         Dim pic As New PictureBox
 
-        Dim X, Y As Int32
-        Dim c As Int32 = cNote(CurIndex)
+        Dim NoteInBar, NoteInNextBar As Int32
+        Dim NoteArea As Int32 = cNote(CurIndex)
 
         pic = fMain.picScore : 'プロパティにアクセスしてアップする財産をここに代入する
 
@@ -26,14 +26,14 @@ Public Class frmPanel
             ' The close button's tag "Close" matches no branch, so it only closes the panel.
             If sender.Tag = "Combine" Then
 
-                X = Combine_Note(CurIndex, 0)
-                Y = Combine_Note(CurIndex, 1)
+                NoteInBar = Combine_Note(CurIndex, 0)
+                NoteInNextBar = Combine_Note(CurIndex, 1)
 
-                ' When both combine candidates exist, the first one (X) is used.
-                If X > 0 Then
-                    Tie.Load(CurIndex, X, pic)
-                ElseIf Y > 0 Then
-                    Tie.Load(CurIndex, Y, pic)
+                ' When both combine candidates exist, the first one (NoteInBar) is used.
+                If NoteInBar > 0 Then
+                    Tie.Load(CurIndex, NoteInBar, pic)
+                ElseIf NoteInNextBar > 0 Then
+                    Tie.Load(CurIndex, NoteInNextBar, pic)
                 End If
 
                 '2014/03/30  追加
@@ -49,9 +49,9 @@ Public Class frmPanel
             ElseIf sender.Tag = "1" Then
                 Note.FixVoice(Voice * 2 - 1, CurIndex, True)
             ElseIf sender.Tag = "#" Then
-                cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurIndex, 1, c), CurIndex, 1)
+                cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurIndex, 1, NoteArea), CurIndex, 1)
             ElseIf sender.Tag = "b" Then
-                cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurIndex, -1, c), CurIndex, -1)
+                cSharpFlat.HalfInterval(cSharpFlat.HalfNote(CurIndex, -1, NoteArea), CurIndex, -1)
             End If
         End With
         IsfPanel = False
@@ -82,7 +82,7 @@ Public Class frmPanel
         ' close button. Melody notes use at most indexes 1 to 4: Delete, b, # and Combine or
         ' Divide.
         Dim Ary1(0 To 4) As String
-        Dim Str1 As String
+        Dim SignName As String
         Dim Ary2(0 To 4) As String
         Dim CurIndex As Int32
         Dim aMax As Int16 = 1
@@ -99,18 +99,18 @@ Public Class frmPanel
         With cNote
             'メロディの場合 ON MELODY
             Voice = .Voice(CurIndex)
-            Dim c As Int32 = cNote(CurIndex)
+            Dim NoteArea As Int32 = cNote(CurIndex)
             If Voice > 0 Then
-                Str1 = cSharpFlat.HalfNote(CurIndex, -1, c)
+                SignName = cSharpFlat.HalfNote(CurIndex, -1, NoteArea)
                 'b
-                If Str1 <> "" Then
+                If SignName <> "" Then
                     aMax = aMax + 1
                     Ary1(aMax) = "b"
                     Ary2(aMax) = "b"
                 End If
                 '#
-                Str1 = cSharpFlat.HalfNote(CurIndex, 1, c)
-                If Str1 <> "" Then
+                SignName = cSharpFlat.HalfNote(CurIndex, 1, NoteArea)
+                If SignName <> "" Then
                     aMax = aMax + 1
                     Ary1(aMax) = "#"
                     Ary2(aMax) = "#"
