@@ -64,8 +64,8 @@ Public Class frmChord
     '*******************************************************************************
     Public Sub ChordBuild(ByVal ChordIndex As Integer, ByVal cArea As Integer)
         Dim n As Integer
-        Dim bnd As Integer
-        Dim lowP As Integer
+        Dim BassPitch As Integer
+        Dim SopranoPitch As Integer
         ' cArea = 0 means no area was chosen. Area falls back to 1 for key lookups, but cArea
         ' stays 0 so the tests below use the full voice ranges and skip the exercise filters.
         If cArea = 0 Then
@@ -119,14 +119,14 @@ Public Class frmChord
             lbl.Dispose()
         Next lbl
 
-        ' With an area chosen, lowP and bnd come from the pitches of voice 4 (soprano) and voice 1
+        ' With an area chosen, SopranoPitch and BassPitch come from the pitches of voice 4 (soprano) and voice 1
         ' (bass) in that area. Without one, they are the outer ends of the whole range.
         If cArea > 0 Then
-            lowP = cCorrect.GetNotePitch(Area, 4, False)
-            bnd = cCorrect.GetNotePitch(Area, 1, False)
+            SopranoPitch = cCorrect.GetNotePitch(Area, 4, False)
+            BassPitch = cCorrect.GetNotePitch(Area, 1, False)
         Else
-            lowP = Score.RangeSopH
-            bnd = Score.RangeBasL
+            SopranoPitch = Score.RangeSopH
+            BassPitch = Score.RangeBasL
         End If
 
         ' The note column moves 7 px right per step of Tonality in either sign. For example,
@@ -143,8 +143,8 @@ Public Class frmChord
                 ' number becomes Order and picks the colour.
                 If CurChord(0) = (iwk + 60 - tonal) Mod 12 Then
                     ' Exercise filter for a chosen area. When IsBase is set, the bass may only
-                    ' take exactly pitch bnd. With cArea = 0 the filter never applies.
-                    If Not (Score.IsExercises And Score.IsBase(Area) And iwk <> bnd And cArea > 0) Then
+                    ' take exactly pitch BassPitch. With cArea = 0 the filter never applies.
+                    If Not (Score.IsExercises And Score.IsBase(Area) And iwk <> BassPitch And cArea > 0) Then
                         Dim Cnote As New ChordNote
                         n += 1                                                  '連番
                         Cnote.Index = n
@@ -163,8 +163,8 @@ Public Class frmChord
                 'テノール
                 For n1 As Integer = 1 To 8
                     If CurChord(n1) = ((iwk + 60 - tonal) Mod 12) Then
-                        ' Same filter for the tenor: with IsBase set, nothing below bnd.
-                        If Not (Score.IsExercises And Score.IsBase(Area) And iwk < bnd And cArea > 0) Then
+                        ' Same filter for the tenor: with IsBase set, nothing below BassPitch.
+                        If Not (Score.IsExercises And Score.IsBase(Area) And iwk < BassPitch And cArea > 0) Then
                             Dim Cnote As New ChordNote
                             n += 1                                              '連番
                             Cnote.Index = n
@@ -184,10 +184,10 @@ Public Class frmChord
             If (iwk >= Score.RangeAltL) And (iwk <= Score.RangeAltH) Then
                 For n1 As Integer = 1 To 8
                     If CurChord(n1) = ((iwk + 60 - tonal) Mod 12) Then
-                        ' When IsBase is not set, the alto drops pitches above lowP. With cArea =
-                        ' 0, lowP is RangeSopH, which no pitch in the loop exceeds, so nothing is
+                        ' When IsBase is not set, the alto drops pitches above SopranoPitch. With cArea =
+                        ' 0, SopranoPitch is RangeSopH, which no pitch in the loop exceeds, so nothing is
                         ' dropped.
-                        If Not (Score.IsExercises And (Not Score.IsBase(Area)) And iwk > lowP) Then
+                        If Not (Score.IsExercises And (Not Score.IsBase(Area)) And iwk > SopranoPitch) Then
                             Dim Cnote As New ChordNote
                             n += 1                                              '連番
                             Cnote.Index = n
@@ -206,7 +206,7 @@ Public Class frmChord
             If (iwk >= Score.RangeSopL) And (iwk <= Score.RangeSopH) Then
                 For n1 As Integer = 1 To 8
                     If CurChord(n1) = ((iwk + 60 - tonal) Mod 12) Then
-                        If Not (Score.IsExercises And Score.IsBase(Area) = False And iwk > lowP) Then
+                        If Not (Score.IsExercises And Score.IsBase(Area) = False And iwk > SopranoPitch) Then
                             Dim Cnote As New ChordNote
                             n += 1                                              '連番
                             Cnote.Index = n
@@ -243,7 +243,7 @@ Public Class frmChord
         sx1 = w + nt
         sy = 100
         sy1 = sy + 112 + 800
-        Dim r As New Rectangle(sx, CInt(sy - 24), sx1, sy1)              '範囲設定
+        Dim r As New Rectangle(sx, sy - 24, sx1, sy1)              '範囲設定
         Gr.FillRectangle(Brushes.LightYellow, r)
         For h As Integer = 1 To 2
             For i As Integer = 1 To 5
@@ -251,9 +251,9 @@ Public Class frmChord
                 If i = 5 Then
                     Exit For
                 End If
-                sy = CInt(sy + 8)
+                sy = sy + 8
             Next i
-            sy = CInt(sy + 56)
+            sy = sy + 56
         Next h
         Gr.Dispose()
         ' The single-voice views pass True so the legend of the full chord stays in place.
@@ -312,13 +312,13 @@ Public Class frmChord
     Private Function HalfCheck(ByVal PitchNumber As Short) As String
         Dim ht As String = ""
         Dim tonal As Short = CShort((Score.Tonality(Area) * 7) + (CInt(Score.IsMinor(Area)) * 3))
-        Dim dum1 As Short = CurChord(3)                                         '♯判定用に使う
-        Dim dum2 As Short = CurChord(5)
-        Dim dum3 As Short = CurChord(7)
+        Dim SharpCheckPitch As Short = CurChord(3)                                         '♯判定用に使う
+        Dim FifthPitch As Short = CurChord(5)
+        Dim SeventhPitch As Short = CurChord(7)
         Dim str As String = ""
         ' With Invert = 1, the 7th-chord branch tests chord slot 0 instead of slot 3.
         If CurChord.Invert = 1 Then
-            dum1 = CurChord(0)
+            SharpCheckPitch = CurChord(0)
         End If
         ' ArrayTonality(Area, ...) is searched as an ascending table. A pitch found in it needs no
         ' accidental and returns "". Otherwise the first larger entry stops the search, and entry
@@ -331,10 +331,10 @@ Public Class frmChord
             End If
             If ArrayTonality(Area, i1) > PitchNumber Then
                 ' The branches are tested in order and the first match wins. For example, group 9
-                ' at slot dum1 takes the 7th branch, not the dim 7 branch. The sign depends on how
+                ' at slot SharpCheckPitch takes the 7th branch, not the dim 7 branch. The sign depends on how
                 ' the area's entry differs from ArrayDefaultTonality at the same index, or at i1 -
                 ' 1 in the branches that look at the note below.
-                If CurChord.Minor And (((PitchNumber + 60 - tonal) Mod 12) = dum2) Then   '短調シンボル
+                If CurChord.Minor And (((PitchNumber + 60 - tonal) Mod 12) = FifthPitch) Then   '短調シンボル
                     If ArrayTonality(Area, i1) < ArrayDefaultTonality(i1) Then            'シャープ' minor
                         ht = "/"
                     ElseIf ArrayTonality(Area, i1) > ArrayDefaultTonality(i1) Then        'フラット'
@@ -342,7 +342,7 @@ Public Class frmChord
                     Else                                                                  'ナチュラル
                         ht = "b"
                     End If
-                ElseIf (CurChord.Group >= 7) And (CurChord.Group <= 10) And (((PitchNumber + 60 - tonal) Mod 12) = dum1) Then '７
+                ElseIf (CurChord.Group >= 7) And (CurChord.Group <= 10) And (((PitchNumber + 60 - tonal) Mod 12) = SharpCheckPitch) Then '７
                     'ダブルシャープ ←
                     If ArrayTonality(Area, i1 - 1) > ArrayDefaultTonality(i1 - 1) Then
                         ht = "N"
@@ -352,7 +352,7 @@ Public Class frmChord
                     Else                                                                            'ナチュラル  ←
                         ht = "#"
                     End If
-                ElseIf (CurChord.Group = 9) And (((PitchNumber + 60 - tonal) Mod 12) = dum3) Then  'dim 7
+                ElseIf (CurChord.Group = 9) And (((PitchNumber + 60 - tonal) Mod 12) = SeventhPitch) Then  'dim 7
                     If ArrayTonality(Area, i1) < ArrayDefaultTonality(i1) Then            'シャープ' dim7
                         ht = "/"
                     ElseIf ArrayTonality(Area, i1) > ArrayDefaultTonality(i1) Then        'フラット'
@@ -369,7 +369,7 @@ Public Class frmChord
                         ht = "b"
                     End If
                 ElseIf Score.IsMinor(Area) Then  '5 minor sharp
-                    If ((CurChord.Group = 10) And (((PitchNumber + 60 - tonal) Mod 12) = dum3)) Then 'dim 7
+                    If ((CurChord.Group = 10) And (((PitchNumber + 60 - tonal) Mod 12) = SeventhPitch)) Then 'dim 7
                         If ArrayTonality(Area, i1) < ArrayDefaultTonality(i1) Then            'シャープ' dim7
                             ht = "/"
                         ElseIf ArrayTonality(Area, i1) > ArrayDefaultTonality(i1) Then        'フラット'
@@ -456,7 +456,7 @@ Public Class frmChord
                         ' SlideWidth, so the two heads don't overlap. For Positions 10, 11 and 12,
                         ' note 11 goes to X + 12 and note 12 stays at X. rs is a copy, so only the
                         ' drawn note and colViewNote see the shift.
-                        If CShort(rs.Position - bu.Position) = 1 Then
+                        If rs.Position - bu.Position = 1 Then
                             If bu.LocationX = X Then
                                 rs.LocationX += SlideWidth
                             End If
@@ -483,8 +483,8 @@ Public Class frmChord
         xx = X
         ' Accidentals are placed from the last shown note back to the first. colS and colX keep
         ' the Position and x of every accidental already drawn, newest last.
-        For yyy = colViewNote.Count To 1 Step -1
-            Dim rs = CType(colViewNote.Item(yyy), ChordNote)
+        For ViewIndex = colViewNote.Count To 1 Step -1
+            Dim rs = CType(colViewNote.Item(ViewIndex), ChordNote)
             str = HalfCheck(rs.PitchNumber)
             If str = "" Then
             Else
@@ -498,7 +498,7 @@ Public Class frmChord
                         If SkipX > 0 Then
                             ' If the oldest accidental of the close run already sits left of X,
                             ' this one goes back to X, so crowded signs alternate columns.
-                            If colX.Item(CInt(dx + 1)) < X Then
+                            If colX.Item(dx + 1) < X Then
                                 xx = X
                             Else
                                 xx = X - (SkipX * 8)
@@ -515,13 +515,13 @@ Public Class frmChord
 
                 ' Only the first character, the sign code, is used. In the full view the sign sits
                 ' 2 px further left than in the single-voice views.
-                cSharpFlat.Draw(str.Substring(0, 1), Brushes.Black, Me.picChord, CInt(xx - 2), rs.LocationY)
+                cSharpFlat.Draw(str.Substring(0, 1), Brushes.Black, Me.picChord, xx - 2, rs.LocationY)
                 colX.Add(xx)
                 colS.Add(rs.Position)
 
                 xx = X
             End If
-        Next yyy
+        Next ViewIndex
 
         '===================Color Lavel =======================
         Call LabelColor()
@@ -551,7 +551,7 @@ Public Class frmChord
                 If colViewNote.Count > 0 Then
                     For m = 1 To colViewNote.Count
                         bNote = CType(colViewNote.Item(m), ChordNote)
-                        If CShort(rs.Position - bNote.Position) = 1 Then
+                        If rs.Position - bNote.Position = 1 Then
                             If bNote.LocationX = X Then
                                 rs.LocationX += SlideWidth
                             End If
@@ -572,8 +572,8 @@ Public Class frmChord
 
         'パス２　 Position HalfTone
         xx = X
-        For yyy = colViewNote.Count To 1 Step -1
-            Dim rs = CType(colViewNote.Item(yyy), ChordNote)
+        For ViewIndex = colViewNote.Count To 1 Step -1
+            Dim rs = CType(colViewNote.Item(ViewIndex), ChordNote)
             str = HalfCheck(rs.PitchNumber)
 
             If str = "" Then
@@ -587,7 +587,7 @@ Public Class frmChord
                     SkipX += 1
                 Else
                     If SkipX > 0 Then
-                        If colX.Item(CInt(dx + 1)) < X Then
+                        If colX.Item(dx + 1) < X Then
                             xx = X
                         Else
                             xx = X - (SkipX * 8)
@@ -608,7 +608,7 @@ Public Class frmChord
 
             xx = X
 Build_BaseExit:
-        Next yyy
+        Next ViewIndex
     End Sub
 
     Private Sub Build_Tenor()
@@ -633,7 +633,7 @@ Build_BaseExit:
                 If colViewNote.Count > 0 Then
                     For m = 1 To colViewNote.Count
                         bNote = CType(colViewNote.Item(m), ChordNote)
-                        If CShort(rs.Position - bNote.Position) = 1 Then
+                        If rs.Position - bNote.Position = 1 Then
                             If bNote.LocationX = X Then
                                 rs.LocationX += SlideWidth
                             End If
@@ -654,8 +654,8 @@ Build_BaseExit:
 
         'パス２　 Position HalfTone
         xx = X
-        For yyy = colViewNote.Count To 1 Step -1
-            Dim rs = CType(colViewNote.Item(yyy), ChordNote)
+        For ViewIndex = colViewNote.Count To 1 Step -1
+            Dim rs = CType(colViewNote.Item(ViewIndex), ChordNote)
             str = HalfCheck(rs.PitchNumber)
 
             If str = "" Then
@@ -667,7 +667,7 @@ Build_BaseExit:
                     SkipX += 1
                 Else
                     If SkipX > 0 Then
-                        If colX.Item(CInt(dx + 1)) < X Then
+                        If colX.Item(dx + 1) < X Then
                             xx = X
                         Else
                             xx = X - (SkipX * 8)
@@ -688,7 +688,7 @@ Build_BaseExit:
 
             xx = X
 Build_TenorExit:
-        Next yyy
+        Next ViewIndex
 
     End Sub
 
@@ -714,7 +714,7 @@ Build_TenorExit:
                 If colViewNote.Count > 0 Then
                     For m = 1 To colViewNote.Count
                         bNote = CType(colViewNote.Item(m), ChordNote)
-                        If CShort(rs.Position - bNote.Position) = 1 Then
+                        If rs.Position - bNote.Position = 1 Then
                             If bNote.LocationX = X Then
                                 rs.LocationX += SlideWidth
                             End If
@@ -735,8 +735,8 @@ Build_TenorExit:
 
         'パス２　 Position HalfTone
         xx = X
-        For yyy = colViewNote.Count To 1 Step -1
-            Dim rs = CType(colViewNote.Item(yyy), ChordNote)
+        For ViewIndex = colViewNote.Count To 1 Step -1
+            Dim rs = CType(colViewNote.Item(ViewIndex), ChordNote)
             str = HalfCheck(rs.PitchNumber)
 
             If str = "" Then
@@ -748,7 +748,7 @@ Build_TenorExit:
                     SkipX += 1
                 Else
                     If SkipX > 0 Then
-                        If colX.Item(CInt(dx + 1)) < X Then
+                        If colX.Item(dx + 1) < X Then
                             xx = X
                         Else
                             xx = X - (SkipX * 8)
@@ -769,7 +769,7 @@ Build_TenorExit:
 
             xx = X
 Build_AltoExit:
-        Next yyy
+        Next ViewIndex
 
     End Sub
 
@@ -795,7 +795,7 @@ Build_AltoExit:
                 If colViewNote.Count > 0 Then
                     For m = 1 To colViewNote.Count
                         bNote = CType(colViewNote.Item(m), ChordNote)
-                        If CShort(rs.Position - bNote.Position) = 1 Then
+                        If rs.Position - bNote.Position = 1 Then
                             If bNote.LocationX = X Then
                                 rs.LocationX += SlideWidth
                             End If
@@ -816,8 +816,8 @@ Build_AltoExit:
 
         'パス２　 Position HalfTone
         xx = X
-        For yyy = colViewNote.Count To 1 Step -1
-            Dim rs = CType(colViewNote.Item(yyy), ChordNote)
+        For ViewIndex = colViewNote.Count To 1 Step -1
+            Dim rs = CType(colViewNote.Item(ViewIndex), ChordNote)
             str = HalfCheck(rs.PitchNumber)
 
             If str = "" Then
@@ -829,7 +829,7 @@ Build_AltoExit:
                     SkipX += 1
                 Else
                     If SkipX > 0 Then
-                        If colX.Item(CInt(dx + 1)) < X Then
+                        If colX.Item(dx + 1) < X Then
                             xx = X
                         Else
                             xx = X - (SkipX * 8)
@@ -850,7 +850,7 @@ Build_AltoExit:
 
             xx = X
 Build_SopranoExit:
-        Next yyy
+        Next ViewIndex
 
     End Sub
 #End Region
@@ -922,11 +922,10 @@ Build_SopranoExit:
     Private Sub LabelColor()
         Dim SP As Short
         Dim z As Integer = 0
-        Dim imgLabel2 As System.Windows.Forms.Label
-        Dim imgLabel5 As System.Windows.Forms.Label
+        Dim SwatchLabel As System.Windows.Forms.Label
+        Dim CaptionLabel As System.Windows.Forms.Label
 
 
-        Dim LabelTop As Integer
         Dim LabelHight As Integer
         Dim LabelWidth As Integer
 
@@ -958,12 +957,11 @@ Build_SopranoExit:
                         Case 8
                             MemoChar = fMessage.StringWord(79)
                     End Select
-                    imgLabel2 = New System.Windows.Forms.Label
-                    LabelTop = CInt(picChord.Height - 42)
+                    SwatchLabel = New System.Windows.Forms.Label
                     LabelHight = 16
                     LabelWidth = 34
-                    With imgLabel2
-                        pnlChord.Controls.Add(imgLabel2)
+                    With SwatchLabel
+                        pnlChord.Controls.Add(SwatchLabel)
                         .AutoSize = False
                         ' SP counts only the colours shown, so columns stay packed without gaps.
                         .Location = New System.Drawing.Point(SP * LabelWidth, 0)
@@ -972,9 +970,9 @@ Build_SopranoExit:
                         .Show()
                     End With
 
-                    imgLabel5 = New System.Windows.Forms.Label
-                    With imgLabel5
-                        pnlChord.Controls.Add(imgLabel5)
+                    CaptionLabel = New System.Windows.Forms.Label
+                    With CaptionLabel
+                        pnlChord.Controls.Add(CaptionLabel)
                         .AutoSize = False
                         .Location = New System.Drawing.Point(SP * LabelWidth, LabelHight)
                         .Size = New System.Drawing.Size(LabelWidth, LabelHight)
@@ -983,8 +981,8 @@ Build_SopranoExit:
                         .Show()
                     End With
                     SP += 1
-                    colColorLabel.Add(imgLabel2)
-                    colColorLabel.Add(imgLabel5)
+                    colColorLabel.Add(SwatchLabel)
+                    colColorLabel.Add(CaptionLabel)
                 End If
             End If
             z += 1
@@ -1120,8 +1118,6 @@ Build_SopranoExit:
         SaveFileDialog1.FileName = "Chord.txt"
 
         If SaveFileDialog1.ShowDialog = DialogResult.OK Then
-            Dim nFL As Integer
-            nFL = FreeFile()
             ' Encoding.Default writes in the system's ANSI code page.
             Dim cSW As New IO.StreamWriter(SaveFileDialog1.FileName, False, System.Text.Encoding.Default)
 
@@ -1145,7 +1141,7 @@ Build_SopranoExit:
                     .Write(CStr(wCH.Tensions) + "  ,  ")
                     .Write(CStr(wCH.Minor) + "  ,  ")
                     'Chord Name
-                    .WriteLine(CStr(wCH.ChordName1) + CStr(wCH.ChordName2) + "/" + CStr(wCH.ChordName3))
+                    .WriteLine(wCH.ChordName1 + wCH.ChordName2 + "/" + wCH.ChordName3)
                 End With
             Next wCH
             cSW.Close()

@@ -153,14 +153,10 @@ Partial Public Class frmPrintPreview
     ''' </summary>
     Private Sub Note_Paste(ByVal Index As Integer, ByVal X As Single, ByVal Y As Single, ByVal Canvas As PictureBox, ByVal PicNum As Short)        'ノートを貼り付けるサブルーチン  --はりつけるのは誰のノート--,オーナーのノート--,音符の座標--
 
-        Dim Text As String
         Dim DotCount As Short
-        Dim Cnt As Integer
         Dim BColor As Brush
 
-        Text = cNote.NotesName(Index)
         DotCount = cNote.Dot(Index)
-        Cnt = GetAreaNumber(Index)
         BColor = Brushes.Black
         If DotCount > 0 Then
             Dot_Paint(Index, X, Y, DotCount, Canvas, BColor, PicNum)
@@ -207,10 +203,10 @@ Partial Public Class frmPrintPreview
 
         Dim currentStep As Integer = GetSteps(Y)
 
-        Dim ca As Single = GetScoreY(1, CShort(currentStep))
-        Dim sa As Single = GetScoreY(2, CShort(currentStep))
-        Dim ta As Single = GetScoreY(3, CShort(currentStep))
-        Dim na As Single = GetScoreY(4, CShort(currentStep))
+        Dim TrebleTopY As Single = GetScoreY(1, CShort(currentStep))
+        Dim TrebleBottomY As Single = GetScoreY(2, CShort(currentStep))
+        Dim BassTopY As Single = GetScoreY(3, CShort(currentStep))
+        Dim BassBottomY As Single = GetScoreY(4, CShort(currentStep))
 
         Dim topX As Single = X - HalfAdjustX - 1
         Dim endX As Single = X + HalfAdjustX
@@ -226,7 +222,7 @@ Partial Public Class frmPrintPreview
         If nPosition < 11 Then
             ' The first ledger line sits one interval beyond the staff line, raised by the line
             ' width.
-            y1 = na + PLineInterval - lineWidth
+            y1 = BassBottomY + PLineInterval - lineWidth
             For i = 1 To CShort((11 - nPosition) \ 2)
                 ' Each line is drawn on the screen box and into the page bitmap. Only the bitmap
                 ' copy reaches the printer.
@@ -236,7 +232,7 @@ Partial Public Class frmPrintPreview
             Next i
 
         ElseIf nPosition > 49 Then
-            y1 = ca - PLineInterval - lineWidth
+            y1 = TrebleTopY - PLineInterval - lineWidth
             For i = 1 To CShort((nPosition - 49) \ 2)
                 graph.DrawLine(Pens.Black, topX, y1, endX, y1)
                 PrintGrafic(PicNum).DrawLine(Pens.Black, topX, y1, endX, y1)
@@ -244,7 +240,7 @@ Partial Public Class frmPrintPreview
             Next i
 
         ElseIf nPosition < 41 And nPosition >= 35 Then
-            y1 = sa + PLineInterval - lineWidth
+            y1 = TrebleBottomY + PLineInterval - lineWidth
             For i = 1 To CShort((41 - nPosition) \ 2)
                 graph.DrawLine(Pens.Black, topX, y1, endX, y1)
                 PrintGrafic(PicNum).DrawLine(Pens.Black, topX, y1, endX, y1)
@@ -252,7 +248,7 @@ Partial Public Class frmPrintPreview
             Next i
 
         ElseIf nPosition > 19 And nPosition <= 28 Then
-            y1 = ta - PLineInterval - lineWidth
+            y1 = BassTopY - PLineInterval - lineWidth
             For i = 1 To CShort((nPosition - 19) \ 2)
                 graph.DrawLine(Pens.Black, topX, y1, endX, y1)
                 PrintGrafic(PicNum).DrawLine(Pens.Black, topX, y1, endX, y1)
@@ -349,7 +345,7 @@ Partial Public Class frmPrintPreview
         Next
 
         Dim rectF1 As Rectangle
-        Dim TonDef As Integer
+        Dim ChordIndex As Integer
         Dim iChord As Integer
         Dim cLabel As ChordLabel
 
@@ -369,25 +365,25 @@ Partial Public Class frmPrintPreview
         For iChord = 1 To colChordLabel.Count
 
             cLabel = CType(colChordLabel(iChord), ChordLabel)
-            TonDef = cCorrect.CheckChord(0, cLabel.Area)
+            ChordIndex = cCorrect.CheckChord(0, cLabel.Area)
 
-            If TonDef > 0 And CurrentArea(cLabel.Area, "NoteCount") > 0 Then
+            If ChordIndex > 0 And CurrentArea(cLabel.Area, "NoteCount") > 0 Then
                 Dim x As Single = NPositionX(cLabel.Area)
                 Dim y As Single = NPositionY(cLabel.Area) + 56 + 7 * 14
                 Dim y2 As Single = NPositionY(cLabel.Area) - 3 * 7
 
                 ' CInt(True) is −1 in Visual Basic, so a minor key lowers the offset by 3. Each
                 ' tonality step adds 7.
-                Dim FontTonDef As Short = Score.Tonality(cLabel.Area) * 7 + CInt(Score.IsMinor(cLabel.Area)) * 3
-                Dim cChord As Chord = colChords(CStr(TonDef))
+                Dim KeyOffset As Short = Score.Tonality(cLabel.Area) * 7 + CInt(Score.IsMinor(cLabel.Area)) * 3
+                Dim cChord As Chord = colChords(CStr(ChordIndex))
 
                 With cChord
                     rectF1 = New Rectangle(x, y, 0, 0)
-                    Dim ChordNum As Short = StringToNumber(.ChordName1) + 60 + FontTonDef
+                    Dim ChordNum As Short = StringToNumber(.ChordName1) + 60 + KeyOffset
                     ' Characters 5 to 9 of the note string, without padding, form the root name.
                     Dim StringChord As String = GetNoteString(ChordNum, cLabel.Area).Substring(5, 5).TrimEnd() & .ChordName2
                     If .ChordName3 <> "" Then
-                        Dim ChordNum2 As Short = StringToNumber(.ChordName3) + 60 + FontTonDef
+                        Dim ChordNum2 As Short = StringToNumber(.ChordName3) + 60 + KeyOffset
                         Dim StringChord2 As String = GetNoteString(ChordNum2, cLabel.Area).Substring(5, 5).TrimEnd()
                         StringChord = StringChord & "/" & StringChord2
                     End If
@@ -462,19 +458,17 @@ Partial Public Class frmPrintPreview
         y2 = PrintNote2.LocationY
         Dim pen As New Pen(Color.Black, 1)
 
-        Dim VoiceKeysu As Short
         Dim VoiceFugo As Short
 
         'タイの描画
         Dim PicWidth As Single      'タイが走る領域の幅
 
-        Dim Tempc As Single
+        Dim HalfArcWidth As Single
         Dim Sita As Single
 
-        VoiceKeysu = PrintNote1.Voice
         ' Odd voices give +1 and even voices −1. Because GDI+ angles run clockwise, +1 bows the
         ' tie below the notes and −1 bows it above.
-        VoiceFugo = CShort((VoiceKeysu Mod 2) * 2 - 1)
+        VoiceFugo = CShort((PrintNote1.Voice Mod 2) * 2 - 1)
         PictureDiameter = PClefWidth
         PicWidth = x2 - x1
         ' The arc is trimmed by 1000 / width degrees at each end. A 100-wide tie starts at 10° and
@@ -499,9 +493,6 @@ Partial Public Class frmPrintPreview
             Dim K As New Rectangle((StepWidth + PLeftMargin) + 1, y1 - PictureDiameter, Canvas.Width - (PStepWidth + PLeftMargin), CInt(PictureDiameter * 2))
             PrintGrafic(PicNum2).FillRectangle(Brushes.White, K)
 
-            Dim PicNum As Short
-            PicNum = CShort(PrintNote2.Area)
-
             Dim DrawStartPos As Single
             DrawStartPos = PrintNote1.LocationX
 
@@ -509,11 +500,11 @@ Partial Public Class frmPrintPreview
             PicWidth = (PStepWidth + PLeftMargin) - DrawStartPos + (PNoteWidth * 3 / 4)
 
             PictureStep = 1000 / PicWidth
-            Tempc = PicWidth / 2
-            Dim middle As Single = Tempc - (PNoteWidth * 3 / 4) '2段目で描画する弧の幅を求める計算式
+            HalfArcWidth = PicWidth / 2
+            Dim middle As Single = HalfArcWidth - (PNoteWidth * 3 / 4) '2段目で描画する弧の幅を求める計算式
             ' Sita is the sweep: acos(middle / half width) in degrees, minus 38. A width of 200
             ' with note width 40 gives acos(70/100) ≈ 45.6°, so about 7.6°.
-            Sita = CSng(Math.Acos(middle / Tempc) * 180 / Math.PI - 38)
+            Sita = CSng(Math.Acos(middle / HalfArcWidth) * 180 / Math.PI - 38)
 
             ' The second arc ends at the second note, so its box starts PicWidth to that note's
             ' left.
@@ -554,22 +545,22 @@ Partial Public Class frmPrintPreview
         Dim BarPerSheet As Short
         Dim PageHeight As Integer               'ページの高さ
         Dim PsheetWidth As Integer              'シート幅
-        Dim M1 As Short
-        Dim B2 As Short
+        Dim SystemCount As Short
+        Dim SlotsPerBar As Short
         Dim LineX2, LineY2 As Single
         Dim StartBar As Short
-        Dim PaperHeight As Single               '１段の高さ
+        Dim SystemHeight As Single               '１段の高さ
         Dim x1, X2, y1, Y2 As Single
         Dim BarPerPageP As Short
-        Dim BeatCount As Short
+        Dim BarsPerSystem As Short
         Dim BarWidth As Single
         Dim k As Integer
 
         colPicPrint.Clear()
 
-        StartBar = 100
-        LeftMargin = 20
-        PaperHeight = 217
+        StartBar = PTopMargin
+        LeftMargin = PLeftMargin
+        SystemHeight = 217
 
         ' Paper sizes in drawing units: A4 portrait is 700 × 1000, A3 doubles it and A5 halves it.
         ' B5 portrait is 615 × 850 and B4 is 850 × 1230. Landscape swaps width and height.
@@ -629,58 +620,58 @@ Partial Public Class frmPrintPreview
 
         ' Slots per bar are the upper number × resolution. Each slot becomes one area, so every
         ' array indexed by area depends on this value.
-        B2 = CShort(Score.TimeSignature_Upper * Score.Resolution)
+        SlotsPerBar = Score.TimeSignature_Upper * Score.Resolution
         ' Bars per system, at 31 units per slot and capped at 4. CShort rounds, so a 700-wide
         ' staff with 8 slots gives 700/248 ≈ 2.8 → 3.
-        BeatCount = CShort(PStepWidth / (B2 * 31))
-        If BeatCount > 4 Then BeatCount = 4
+        BarsPerSystem = CShort(PStepWidth / (SlotsPerBar * 31))
+        If BarsPerSystem > 4 Then BarsPerSystem = 4
 
         If Score.Bars > 5 Then
             ' Number of systems, rounded up: 10 bars at 3 per system give 9 \ 3 + 1 = 4.
-            M1 = CShort((Score.Bars - 1) \ BeatCount + 1)
-            ReDim PBarsForStep(M1)
-            For iStep = 1 To M1
-                PBarsForStep(iStep) = BeatCount
+            SystemCount = CShort((Score.Bars - 1) \ BarsPerSystem + 1)
+            ReDim PBarsForStep(SystemCount)
+            For iStep = 1 To SystemCount
+                PBarsForStep(iStep) = BarsPerSystem
             Next
 
             ' The surplus is removed one bar at a time from the first systems. With 4 × 3 = 12
             ' places for 10 bars, 2 are over, so the systems hold 2, 2, 3 and 3 bars.
-            For iBar = 1 To (BeatCount - Score.Bars Mod BeatCount) Mod BeatCount
+            For iBar = 1 To (BarsPerSystem - Score.Bars Mod BarsPerSystem) Mod BarsPerSystem
                 PBarsForStep(iBar) -= 1
             Next
 
-            For iStep = 1 To M1
+            For iStep = 1 To SystemCount
                 If PBarsForStep(iStep) > maxStep Then
                     maxStep = PBarsForStep(iStep)
                 End If
             Next
             ' Widens the staff to at least 22 per slot plus 11 per bar. For example, 8 slots and 3
             ' bars need 561.
-            If PStepWidth < (MinNoteWidth * B2 * maxStep + ((MinNoteWidth / 2) * maxStep)) Then
-                PStepWidth = CInt(MinNoteWidth * B2 * maxStep + ((MinNoteWidth / 2) * maxStep))
+            If PStepWidth < (MinNoteWidth * SlotsPerBar * maxStep + ((MinNoteWidth / 2) * maxStep)) Then
+                PStepWidth = CInt(MinNoteWidth * SlotsPerBar * maxStep + ((MinNoteWidth / 2) * maxStep))
             End If
 
         Else
-            M1 = 1
-            ReDim PBarsForStep(M1)
-            PBarsForStep(M1) = CShort(Score.Bars)
-            If PStepWidth < (MinNoteWidth * B2 * Score.Bars + ((MinNoteWidth / 2) * Score.Bars)) Then
-                PStepWidth = CInt(MinNoteWidth * B2 * Score.Bars + ((MinNoteWidth / 2) * Score.Bars))
+            SystemCount = 1
+            ReDim PBarsForStep(SystemCount)
+            PBarsForStep(SystemCount) = CShort(Score.Bars)
+            If PStepWidth < (MinNoteWidth * SlotsPerBar * Score.Bars + ((MinNoteWidth / 2) * Score.Bars)) Then
+                PStepWidth = CInt(MinNoteWidth * SlotsPerBar * Score.Bars + ((MinNoteWidth / 2) * Score.Bars))
             Else
-                ' With five bars or fewer, the width is scaled by Bars / BeatCount, so 5 bars at 3
+                ' With five bars or fewer, the width is scaled by Bars / BarsPerSystem, so 5 bars at 3
                 ' per system widen it by 5/3.
-                PStepWidth = CInt(PStepWidth * (Score.Bars / BeatCount))
+                PStepWidth = CInt(PStepWidth * (Score.Bars / BarsPerSystem))
             End If
         End If
 
         ' Systems per page: a 1000-high page holds 4 systems of 217.
-        BarPerSheet = CShort(PageHeight \ PaperHeight)
+        BarPerSheet = CShort(PageHeight \ SystemHeight)
         ' This is the last page index, not the page count. With 4 systems a page, four systems
         ' give 0, five give 1 and nine give 2.
-        PrintPage = CShort((M1 - 1) \ BarPerSheet)
+        PrintPage = CShort((SystemCount - 1) \ BarPerSheet)
 
         ReDim PageStep(PrintPage)
-        BarPerPageP = M1
+        BarPerPageP = SystemCount
         For iStep = 0 To PrintPage
             If BarPerPageP > BarPerSheet Then
                 PageStep(iStep) = BarPerSheet
@@ -724,12 +715,9 @@ Partial Public Class frmPrintPreview
             LineX1 = LeftMargin
             LineY2 = LineY
             LineX2 = LineX1 + PStepWidth
-            x1 = LineX1
-            X2 = LineX1
-            y1 = LineY
 
             ' Each system is 5 treble lines (28), a 49 gap, 5 bass lines (28) and a 112 gap. That
-            ' makes 217 in all, matching PaperHeight and GetScoreY.
+            ' makes 217 in all, matching SystemHeight and GetScoreY.
             For iStep = 1 To PageStep(k)
                 '五線の描画
                 For iBar = 1 To 2
@@ -754,12 +742,12 @@ Partial Public Class frmPrintPreview
             X2 = LeftMargin
             y1 = StartBar
             ' Barlines run from the top treble line to the bottom bass line, 100 to 205.
-            Y2 = StartBar + PaperHeight - PScoreInterval
+            Y2 = StartBar + SystemHeight - PScoreInterval
 
             ReDim PBarWidth(PageStep(k))
 
             '小節数は段に対して変動する,段数はページに対して変動
-            ReDim PNotesPositionX(PageStep(k), 5, B2)
+            ReDim PNotesPositionX(PageStep(k), 5, SlotsPerBar)
             ReDim PNotesPositionY(PageStep(k))
 
             '拍子記号の幅
@@ -782,7 +770,7 @@ Partial Public Class frmPrintPreview
             For iStep = 1 To PageStep(k)   '段ごとに
                 ' A bar holds its slots plus half a slot, and the first slot sits 3/4 of a note
                 ' width after the barline. A 200-wide bar of 8 slots puts notes about 23.5 apart.
-                PNoteWidth = PBarWidth(iStep) / (B2 + 0.5)
+                PNoteWidth = PBarWidth(iStep) / (SlotsPerBar + 0.5)
                 PNotesPositionY(iStep) = Y2 + 14
 
                 ' iBar runs up to the bar count inclusive so the closing barline is drawn too.
@@ -827,7 +815,7 @@ Partial Public Class frmPrintPreview
 
                         If (iBar <> PBarsForStep(iStep + k * BarPerSheet)) Then
                             BarNum += 1
-                            For iLine = 1 To B2
+                            For iLine = 1 To SlotsPerBar
                                 ' 拍子記号の幅を考慮し音符を配置する
                                 AreaNum += 1
 
@@ -848,8 +836,8 @@ Partial Public Class frmPrintPreview
                 x1 = LeftMargin
                 X2 = LeftMargin
 
-                y1 = StartBar + PaperHeight * iStep
-                Y2 = StartBar + PaperHeight * (iStep + 1) - PScoreInterval
+                y1 = StartBar + SystemHeight * iStep
+                Y2 = StartBar + SystemHeight * (iStep + 1) - PScoreInterval
             Next iStep
 
             Dim FontTempo As Font = New Font("mfont3", 108)
