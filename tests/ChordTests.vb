@@ -1,5 +1,5 @@
 ''' <summary>
-''' The chord table (cChord.Load), the chord trees, the chord box and chord recognition (issue 5).
+''' The chord table (cChord.Load), the chord trees, the chord box and chord recognition.
 ''' </summary>
 Public Class ChordTests
     ' File > New with only the chords tagged Tags checked in dlgNew's chord tree (C major).
@@ -36,7 +36,7 @@ Public Class ChordTests
         Return Count
     End Function
 
-    ' J4/J14: the checked chords are loaded and listed in the chord window's tree; a click on one
+    ' The checked chords are loaded and listed in the chord window's tree; a click on one
     ' (a real pointer click, so that the window system handles it) builds it there under its name
     ' and chord symbol, and its tones stay drawn on the window's staff.
     <Fact>
@@ -66,7 +66,7 @@ Public Class ChordTests
              End Sub)
     End Sub
 
-    ' J13: a chord chosen in an area's chord box is put on its chord label by name and number.
+    ' A chord chosen in an area's chord box is put on its chord label by name and number.
     <Fact>
     Public Sub ChordChosenInTheBoxShowsItsName()
         OnUi(Sub()
@@ -85,7 +85,7 @@ Public Class ChordTests
              End Sub)
     End Sub
 
-    ' J13, J14: the pointer over a chord label (moved for real, so that the window system raises
+    ' The pointer over a chord label (moved for real, so that the window system raises
     ' the label's events) widens it and shows its chord in frmChord once; leaving restores it.
     <Fact>
     Public Sub HoverShowsTheChordOnce()
@@ -110,7 +110,7 @@ Public Class ChordTests
              End Sub)
     End Sub
 
-    ' J16: Correct All recognises V and IV from the loaded chords and reports V to IV (fault 104).
+    ' Correct All recognises V and IV from the loaded chords and reports V to IV (fault 104).
     <Fact>
     Public Sub CorrectAllReportsVToIV()
         OnUi(Sub()
@@ -133,7 +133,7 @@ Public Class ChordTests
              End Sub)
     End Sub
 
-    ' J19/J20: files and old .hm imports load chord numbers; minor chords are n + 1000 and hold
+    ' Files and old .hm imports load chord numbers; minor chords are n + 1000 and hold
     ' pitch classes of the harmonic minor, and numbers the table lacks are refused.
     <Fact>
     Public Sub LoadAddsMinorChordsAndRefusesUndefinedNumbers()

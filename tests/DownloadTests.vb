@@ -1,5 +1,5 @@
 ''' <summary>
-''' J3: frmDownload against the stand-in servers of stubs/server (issue 8). VerCheck opens it with
+''' frmDownload against the stand-in servers of stubs/server. VerCheck opens it with
 ''' the version file's fifth number as its Tag; the tests open it the same way.
 ''' </summary>
 Public Class DownloadTests

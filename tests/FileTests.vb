@@ -1,5 +1,5 @@
 Public Class FileTests
-    ' J21, J24 and J19: a score saved with Save As opens again with its note and chord label; an
+    ' A score saved with Save As opens again with its note and chord label; an
     ' unknown ID makes it unlicensed, with message 326 and the Add License link.
     <Fact>
     Public Sub SaveAsThenOpenRestoresTheScore()
@@ -16,7 +16,7 @@ Public Class FileTests
                  ' The question whether to save unfrozen notes is answered OK.
                  WithMessageBox(Sub() WithFileDialog(fIO.SaveFileDialog1, Path, Sub() Forms.frmBase.ToolStripMenuItemSaveAs.PerformClick()), "OK")
                  Assert.True(IO.File.Exists(Path))
-                 ' J24: the saved exercise gets its panel in the chosen work folder.
+                 ' The saved exercise gets its panel in the chosen work folder.
                  fIO.SetWorkFolder(IO.Path.GetDirectoryName(Path))
                  Assert.Equal({Path}, fIO.pnlBase.Controls.Cast(Of Control).Select(Function(c) CStr(c.Tag)).ToArray())
                  Assert.True(HoldLine(fIO.pnlBase.Controls(0).Controls.OfType(Of Label)))
@@ -32,13 +32,13 @@ Public Class FileTests
                  Assert.Equal(Box.Items(1), CType(colChordLabel(1), ChordLabel).Text)
                  Assert.False(IsLicense)
                  Assert.True(Forms.frmBase.lblAddLicense.Visible)
-                 ' J23: a question file is not deleted; only answers are.
+                 ' A question file is not deleted; only answers are.
                  Assert.Equal({fMessage.StringWord(303)}, WithMessageBox(Sub() Forms.frmBase.DeleteFileToolStripMenuItem.PerformClick()).ToArray())
                  Assert.True(IO.File.Exists(Path))
              End Sub)
     End Sub
 
-    ' J22, J23: the stand-in server's sample, opened after a new exercise was made, opens licensed,
+    ' The stand-in server's sample, opened after a new exercise was made, opens licensed,
     ' as a sample, and out of the new exercise's edit mode. With the upper voices of its first
     ' area written, Add answer writes Answer\Sample01_01.hmn, graded as in progress, and leaves
     ' the question as it was; the work folder's panel lists it; Replace overwrites that answer;
@@ -84,7 +84,7 @@ Public Class FileTests
         Return Record
     End Function
 
-    ' J20: File > Open takes an old .hm file, also after an exercise at chord-assistant level 1:
+    ' File > Open takes an old .hm file, also after an exercise at chord-assistant level 1:
     ' its bars, note and chord label come in, and the old-file panel of dlgNew finishes the
     ' import.
     <Fact>

@@ -1,5 +1,5 @@
 Public Class HelpTests
-    ' J28: Help > Contents hands the help file to the help viewer (a script here that logs what it
+    ' Help > Contents hands the help file to the help viewer (a script here that logs what it
     ' got); the web-site link, which nothing here can open, reports that in a message.
     <Fact>
     Public Sub HelpIsHandedOnAndAFailedLinkIsReported()

@@ -1,5 +1,5 @@
 Public Class IndicatorTests
-    ' J31: the indicator's button, inside the closed window, opens and closes the score
+    ' The indicator's button, inside the closed window, opens and closes the score
     ' information, held whole in the opened window, and the chord window below returns to its
     ' place; the voice label, shown whole with its text, ends keyboard entry when clicked; the
     ' window's panel shows both.

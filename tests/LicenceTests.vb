@@ -24,7 +24,7 @@ Public Class LicenceTests
         IO.File.Delete(FileName)
     End Function
 
-    ' J19: a score of one's own with an unknown ID opens unlicensed, with the Add License link,
+    ' A score of one's own with an unknown ID opens unlicensed, with the Add License link,
     ' and Play is refused with its message. Another product's file is refused with its message,
     ' and the score shows again.
     <Fact>
@@ -66,7 +66,7 @@ Public Class LicenceTests
              End Sub)
     End Sub
 
-    ' J30: only keys of the forms frmRegist's boxes take pass the key check.
+    ' Only keys of the forms frmRegist's boxes take pass the key check.
     <Fact>
     Public Sub J30_KeyCheckTakesOnlyTheFormsOfTheBoxes()
         OnUi(Sub()
@@ -84,7 +84,7 @@ Public Class LicenceTests
         f.txtID1.Text = "12D4" : f.txtID2.Text = "5D78" : f.txtID3.Text = "90AB" : f.txtID4.Text = "CDEF"
     End Sub
 
-    ' J30: Register with a well-formed key goes to the registration page, which answers nothing
+    ' Register with a well-formed key goes to the registration page, which answers nothing
     ' here, so the page never says "complete" and nothing is stored.
     <Fact>
     Public Sub J30_WellFormedKeyIsNotRegisteredWithoutTheServer()
@@ -106,7 +106,7 @@ Public Class LicenceTests
              End Sub)
     End Sub
 
-    ' J30: Add License, then Remove License, from the Help menu: removing a key that is not
+    ' Add License, then Remove License, from the Help menu: removing a key that is not
     ' registered here gives its message, also when the earlier dialog is disposed (or collected)
     ' meanwhile: Mono then shut its browser engine down, and the message failed.
     <Fact>
@@ -131,7 +131,7 @@ Public Class LicenceTests
              End Sub)
     End Sub
 
-    ' J30: "Delete", an empty entry, the plain old marker and an entry of another volume count
+    ' "Delete", an empty entry, the plain old marker and an entry of another volume count
     ' as not registered.
     <Theory>
     <InlineData("Delete")>

@@ -1,8 +1,8 @@
 ''' <summary>
-''' The message window: Correct All lists each fault with its bar, beat, voices and text (issue 4).
+''' The message window: Correct All lists each fault with its bar, beat, voices and text.
 ''' </summary>
 Public Class MessageTests
-    ' J16: a new score (dlgNew: I and V, 2/2) with I -> V written in its first two areas, bass and
+    ' A new score (dlgNew: I and V, 2/2) with I -> V written in its first two areas, bass and
     ' tenor a fifth apart both times, tenor and alto 17 semitones apart in the first. The toolbar
     ' Correct button lists the parallel fifths and the spacing fault, and the status line counts them.
     ' The message window ends above the status bar from the start, so that its list scrolls to
@@ -27,7 +27,7 @@ Public Class MessageTests
                  Next
                  Forms.frmBase.ToolStripbtnCorrect.PerformClick()
                  Assert.Contains("Bar 1, Beat 1: Bass - Tenor: Parallel fifths", fMessage.lstMessage.Items.Cast(Of String))
-                 ' Issue 12: the first area's own spacing fault is listed too, and counted.
+                 ' The first area's own spacing fault is listed too, and counted.
                  Assert.Contains("Bar 1, Beat 1: Tenor - Alto: Tenor and alto are too far apart", fMessage.lstMessage.Items.Cast(Of String))
                  With fMessage
                      Assert.Equal(.StringWord(309) & .StringWord(310) & .lstMessage.Items.Count & .StringWord(312), Forms.frmBase.lblMessage.Text)

@@ -1,5 +1,5 @@
 Public Class NaviTests
-    ' J25: the Quick Menu shows a tab for each exercise volume under DocFolderPath and a panel for
+    ' The Quick Menu shows a tab for each exercise volume under DocFolderPath and a panel for
     ' its Standard course, marked not registered on this copy. Clicking down to the sample's
     ' tenth stage, one with a four-letter title, opens that folder as the work folder.
     <Fact>

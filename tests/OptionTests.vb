@@ -1,5 +1,5 @@
 Public Class OptionTests
-    ' J27 and J1: Options set the musical language and the creator ID, and SaveConfig writes them
+    ' Options set the musical language and the creator ID, and SaveConfig writes them
     ' to User2.cfg, from which the next start reads them.
     <Fact>
     Public Sub OptionsAreKeptInUser2Cfg()

@@ -1,5 +1,5 @@
 Public Class PlayTests
-    ' J18: the play controls open from frmControl's own button (inside the closed docked window);
+    ' The play controls open from frmControl's own button (inside the closed docked window);
     ' with the fastest tempo, the guitar and the soprano alone, play from the top sends the program
     ' change and the entered soprano notes (velocity 100) to the MIDI device, and not the bass.
     ' Closing the controls returns the file list below them to its place.

@@ -1,5 +1,5 @@
 Public Class PrintTests
-    ' J26: the print preview lays the score out on A4 pages of the printer (.ci/run sets up CUPS's
+    ' The print preview lays the score out on A4 pages of the printer (.ci/run sets up CUPS's
     ' PDF printer). The preview takes its page title up to ".hmn" in the score's title.
     <Fact>
     Public Sub PreviewLaysOutThePages()
@@ -33,7 +33,7 @@ Public Class PrintTests
                  End Sub)
     End Sub
 
-    ' J26: Page Setup turns the page to landscape: the preview lays the score out on a landscape
+    ' Page Setup turns the page to landscape: the preview lays the score out on a landscape
     ' page, and its Print sends that page, in landscape, through the print dialog to the printer;
     ' Portrait again gives the portrait page.
     <Fact>

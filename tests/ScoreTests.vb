@@ -1,5 +1,5 @@
 Public Class ScoreTests
-    ' J4: clicking the empty staff opens dlgNew; OK makes an empty score with a chord label per
+    ' Clicking the empty staff opens dlgNew; OK makes an empty score with a chord label per
     ' area, within the trial limits of an unregistered copy.
     <Fact>
     Public Sub NewExerciseFromTheEmptyStaff()
@@ -33,7 +33,7 @@ Public Class ScoreTests
         Return MaxNotesIndex
     End Function
 
-    ' J8: a note entered without a chosen voice stays unvoiced until its voice button is pressed.
+    ' A note entered without a chosen voice stays unvoiced until its voice button is pressed.
     <Fact>
     Public Sub VoiceButtonGivesUnvoicedNotesTheirVoice()
         OnUi(Sub()
@@ -47,7 +47,7 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J9, J10: the selected note is raised a half step, then deleted.
+    ' The selected note is raised a half step, then deleted.
     <Fact>
     Public Sub SharpThenDeleteTheSelectedNote()
         OnUi(Sub()
@@ -62,7 +62,7 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J9 from the note panel: right-clicking a note opens frmPanel, whose Delete deletes the note
+    ' From the note panel: right-clicking a note opens frmPanel, whose Delete deletes the note
     ' and closes the panel, and the program goes on.
     <Fact>
     Public Sub NotePanelDeletesTheNote()
@@ -78,7 +78,7 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J11: a clicked note is tied to the next note of its voice and pitch, and untied again. A
+    ' A clicked note is tied to the next note of its voice and pitch, and untied again. A
     ' soprano tie bends above its notes and an alto tie below them.
     <Fact>
     Public Sub TieAndUntie()
@@ -105,7 +105,7 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J12: a lone automatic note lasts to the end of its bar (2/2); a fixed-length one keeps one
+    ' A lone automatic note lasts to the end of its bar (2/2); a fixed-length one keeps one
     ' slot (the insert point is set by clicking the position label of area 3).
     <Fact>
     Public Sub FixedOrAutomaticLength()
@@ -121,7 +121,7 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J5: an exercise's notes are frozen and unfrozen, then Initial Edit shortens it to 3 bars and
+    ' An exercise's notes are frozen and unfrozen, then Initial Edit shortens it to 3 bars and
     ' puts the notes back on the new layout; a note of bar 4 is disabled, also when OK is first
     ' refused for an empty ID, and the pointer goes on over the shorter score.
     <Fact>
@@ -161,7 +161,7 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J15: in the sample exercise, whose Modulation flag is set, the indicator's key-change label
+    ' In the sample exercise, whose Modulation flag is set, the indicator's key-change label
     ' shows its whole text; right-clicking a chord label offers the keys; choosing G major from
     ' area 3 on changes the key there, shows it, and spells F as F sharp; choosing it again keeps
     ' it shown.
@@ -190,7 +190,7 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J17: without chord assistance a chord label lists every chord; at level 1 in an exercise
+    ' Without chord assistance a chord label lists every chord; at level 1 in an exercise
     ' with a given bass only the chords over the area's bass (C). The menus set both levels.
     <Fact>
     Public Sub AssistantAndCorrectionLevels()
@@ -236,7 +236,7 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J6: moving over an area and clicking the upper staff places a note at that staff position.
+    ' Moving over an area and clicking the upper staff places a note at that staff position.
     <Fact>
     Public Sub MouseEntersANoteAtThePointedPitch()
         OnUi(Sub()
@@ -252,7 +252,7 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J6, J7, J18: a press of Up, Right or Space reaches frmMain through the key pre-processing
+    ' A press of Up, Right or Space reaches frmMain through the key pre-processing
     ' once: the selected note goes one staff step up, the insert point one area on, and the music
     ' starts.
     <Fact>
@@ -272,7 +272,7 @@ Public Class ScoreTests
              End Sub)
     End Sub
 
-    ' J7: with the soprano chosen, key 5 enters G4 at the insert point and moves it on.
+    ' With the soprano chosen, key 5 enters G4 at the insert point and moves it on.
     <Fact>
     Public Sub KeyboardEntersTheChosenVoice()
         OnUi(Sub()

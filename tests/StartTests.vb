@@ -1,5 +1,5 @@
 Public Class StartTests
-    ' J1: the program starts with its child windows and an empty staff.
+    ' The program starts with its child windows and an empty staff.
     <Fact>
     Public Sub StartShowsTheWindowsAndAnEmptyStaff()
         OnUi(Sub()
@@ -9,7 +9,7 @@ Public Class StartTests
              End Sub)
     End Sub
 
-    ' J2: the start guide's check box sets both flags that VerCheck tests, and SaveConfig keeps
+    ' The start guide's check box sets both flags that VerCheck tests, and SaveConfig keeps
     ' them in User2.cfg for the next start.
     <Fact>
     Public Sub GuideCheckBoxIsKeptForTheNextStart()
@@ -27,7 +27,7 @@ Public Class StartTests
              End Sub)
     End Sub
 
-    ' J29: Help > About shows the program's title, version and copyright, and OK closes it.
+    ' Help > About shows the program's title, version and copyright, and OK closes it.
     <Fact>
     Public Sub AboutBoxShowsTheProgram()
         OnUi(Sub()
