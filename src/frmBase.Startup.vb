@@ -75,13 +75,6 @@ Partial Public Class frmBase
                 SplashScreen1.Init("起動中")
             End If
 
-
-            Dim cW, cH As Integer
-            With Screen.PrimaryScreen.WorkingArea
-                cW = .Width
-                cH = .Height
-            End With
-
             MaxPosition = 53 '74 - 41 + 20 = 53
             MinPosition = 7 '55 - 48 = 7
             'Build the Main window 
@@ -554,10 +547,10 @@ Partial Public Class frmBase
     ''' background worker reads them.
     ''' </summary>
     Private Function ExercisesCopy(ByVal Item As String) As String
-        Dim IsFirstCopy As Boolean
+        Dim ExercisesFolderExists As Boolean
         SourceFol = Application.StartupPath + "\" + Item
         DestinationFol = DocFolderPath & "\" + Item
-        Dim MM As String = ""
+        Dim Result As String = ""
         Try
             Me.Cursor = Cursors.WaitCursor
             If My.Computer.FileSystem.DirectoryExists(SourceFol) Then
@@ -572,11 +565,11 @@ Partial Public Class frmBase
                     Next
                 End If
                 If My.Computer.FileSystem.DirectoryExists(DocFolderPath & "\Exercises") Then
-                    IsFirstCopy = True
+                    ExercisesFolderExists = True
                 End If
                 ' CInt(True) is -1 in VB, so the index is 438 when the Exercises folder already
                 ' exists and 440 when it does not.
-                SplashMessage = fMessage.StringWord(438 + (CInt(IsFirstCopy) + 1) * 2)
+                SplashMessage = fMessage.StringWord(438 + (CInt(ExercisesFolderExists) + 1) * 2)
                 Dim ReSet As Integer = 0
                 If Item = "Title" Then
                     Try
@@ -584,7 +577,7 @@ Partial Public Class frmBase
                         ' return value.
                         My.Computer.FileSystem.CopyDirectory(SourceFol, DestinationFol, True)
                     Catch ex As Exception
-                        MM = ex.Message
+                        Result = ex.Message
                         Exit Try
 
                     End Try
@@ -596,7 +589,7 @@ Partial Public Class frmBase
                     RunWork = True
                     WorkError = ""
                     BackgroundWorker1.RunWorkerAsync()
-                    Dim P As Short = 0
+                    Dim DotCount As Short = 0
                     Dim Msg As String = SplashMessage
                     Do
                         System.Threading.Thread.Sleep(2000)
@@ -605,39 +598,39 @@ Partial Public Class frmBase
                         ' is not running. Its copy error, if any, is the return value.
                         If Not RunWork Then
                             BackgroundWorker1.CancelAsync()
-                            MM = WorkError
+                            Result = WorkError
                             Exit Do
                         End If
 
                         ' One dot is added every 2 seconds. After the sixth dot the text goes back
                         ' to the plain message.
                         Msg += "."
-                        P += 1
+                        DotCount += 1
                         lblMessage.Text = Msg
                         StatusStrip1.Refresh()
-                        If P > 5 Then
+                        If DotCount > 5 Then
                             Msg = SplashMessage
-                            P = 0
+                            DotCount = 0
                             ReSet += 1
                         End If
                         If ReSet > 5 Then
                             ' Same pattern as the splash message: 446 when the Exercises folder
                             ' exists, 448 when it does not.
-                            MM = fMessage.StringWord(446 + (CInt(IsFirstCopy) + 1) * 2)
+                            Result = fMessage.StringWord(446 + (CInt(ExercisesFolderExists) + 1) * 2)
                             Exit Do
                         End If
                     Loop
                 End If
             Else
-                MM = "Not found"
+                Result = "Not found"
             End If
         Catch ex As Exception
-            MM = ex.Message
+            Result = ex.Message
         Finally
             Me.Cursor = Cursors.Default
         End Try
 
-        Return MM
+        Return Result
     End Function
     '-- BackgroundWorker1 is Data copy part
     Private Sub BackgroundWorker1_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork

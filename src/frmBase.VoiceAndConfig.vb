@@ -8,8 +8,6 @@ Partial Public Class frmBase
     Public Sub FinishKeyPress()
         ' キー入力の終了
         If CurInsertArea > 0 Then
-            Dim lbl As Label
-            lbl = collblPos(CurInsertArea)
             fMain.CheckNotePitch(CurInsertArea)
             CurInsertArea = 0
             StartPlayArea = 1
@@ -31,14 +29,14 @@ Partial Public Class frmBase
         ' Any entry still in progress is closed and its pitch checked before the voice changes,
         ' and the voice indicator is cleared.
         FinishKeyPress()
-        Dim lbl2 As Label = fIndicator.lblVoice
-        If lbl2.Tag = Voice Then GoTo Ex
+        Dim VoiceLabel As Label = fIndicator.lblVoice
+        If VoiceLabel.Tag = Voice Then GoTo Ex
         ' The label text is taken from the message table at Voice plus 103, so voice 1 reads entry
         ' 104.
-        lbl2.Text = fMessage.StringWord(Voice + 103)
-        lbl2.Visible = True
-        lbl2.Tag = Voice
-        lbl2 = Nothing
+        VoiceLabel.Text = fMessage.StringWord(Voice + 103)
+        VoiceLabel.Visible = True
+        VoiceLabel.Tag = Voice
+        VoiceLabel = Nothing
         CurInsertArea = 0
         ' If no area is left to fill, FinishKeyPress hides the indicator that was just shown.
         NextArea = fMain.NextArea(False)

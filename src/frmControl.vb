@@ -333,7 +333,7 @@ Public Class frmControl
     ' While StartFlag is False, the current area plays at once without waiting for msecTempo. This
     ' applies at start and after a pause.
     If msec >= msecTempo Or StartFlag = False Then
-      Dim ValuePitch As Short
+      Dim Velocity As Short
       Dim PosLabel As Label
       Dim maxY As Integer = 271
 
@@ -370,15 +370,15 @@ Public Class frmControl
       For i As Integer = 1 To 4
         ' Voices 1 and 4 play at velocity 100 and the two inner voices at 85.
         If i = 1 Or i = 4 Then
-          ValuePitch = 100
+          Velocity = 100
         Else
-          ValuePitch = 85
+          Velocity = 85
         End If
         If ArrayPitch(PlayArea, i) > 0 Then
           ' When no solo is set (lblSolo hidden), all voices sound. Otherwise only voices whose
           ' ArraySolo is 1 sound.
           If ArraySolo(i) = 1 Or fIndicator.lblSolo.Visible = False Then
-            Call midi_on(ArrayPitch(PlayArea, i), ValuePitch)
+            Call midi_on(ArrayPitch(PlayArea, i), Velocity)
             ' OnNote keeps the sounding pitch because a continuation area holds 0 in ArrayPitch,
             ' and the later note-off needs the real pitch.
             OnNote(i) = ArrayPitch(PlayArea, i)
